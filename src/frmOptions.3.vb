@@ -1,0 +1,500 @@
+Option Explicit On
+
+Imports System.Net, System.Drawing, System.Threading
+Imports Scheduler
+
+Partial Public Class frmOptions
+    Inherits System.Windows.Forms.Form
+
+    'for sorting devices and setting device options
+#Region " Sort Devices "
+
+    ''' <summary>
+    ''' Moves the selected device one place later in the display order and redraws the gadget so the
+    ''' new order shows at once.
+    ''' </summary>
+    Private Sub MoveDown()
+        Dim Item As TaggedString
+        Dim NewItem As TaggedString
+        Dim i As Integer
+        Dim SaveIndex As Integer
+        Dim OldPosition As Integer
+
+        ' With no selection, or with the last row selected, there is nothing below to swap with,
+        ' so this beeps and changes nothing. While the button is held at the bottom, each timer
+        ' tick beeps again.
+        If (lstSortDevices.SelectedIndex < 0 Or lstSortDevices.SelectedIndex >= lstSortDevices.Items.Count - 1) Then Beep() : Exit Sub
+        Item = lstSortDevices.Items(lstSortDevices.SelectedIndex)
+        NewItem = lstSortDevices.Items(lstSortDevices.SelectedIndex + 1)
+
+        ' The move swaps the SortPosition values of the selected device and the one below it in
+        ' DeviceTable. The list items themselves are not moved; the rebuilt list takes its order
+        ' from SortPosition.
+        OldPosition = DeviceTable(NewItem.Tag).SortPosition
+        DeviceTable(NewItem.Tag).SortPosition = DeviceTable(Item.Tag).SortPosition
+        DeviceTable(Item.Tag).SortPosition = OldPosition
+
+        ' The index is saved before the list is rebuilt so the selection can follow the moved
+        ' device one row down.
+        SaveIndex = lstSortDevices.SelectedIndex
+        Application.DoEvents()
+        PopulateSortedDevicesList()
+        Application.DoEvents()
+        lstSortDevices.SelectedIndex = SaveIndex + 1
+
+        'Redraw the devices on the gadget
+        GadgetForm.DisplayDeviceList()
+        Application.DoEvents()
+        Me.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' MoveUp runs at once so a single click moves one place. The timer then repeats the move for
+    ''' as long as the button is held.
+    ''' </summary>
+    Private Sub picUp_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUp.MouseDown
+        'Used to start the timer running for moving devices up in the list for when a button is held down
+        UpButtonActive = True
+        MoveUp()
+        tmrSort.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Clearing the flag is enough to stop repeating, because the next tick sees it False and does
+    ''' not restart the timer.
+    ''' </summary>
+    Private Sub picUp_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUp.MouseUp
+        'Used to stop the timer when the button is releases
+        UpButtonActive = False
+    End Sub
+
+    ''' <summary>
+    ''' The timer is stopped before the move and restarted only after it, so a slow move cannot
+    ''' overlap the next tick. When neither flag is set the timer stays stopped, which is how
+    ''' releasing the button ends the repeat.
+    ''' </summary>
+    Private Sub tmrSort_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSort.Tick
+        'Triggers until the button is released, moving the device up/down if the buttons are pressed
+        tmrSort.Stop()
+        If UpButtonActive = True Then
+            MoveUp()
+            tmrSort.Start()
+        ElseIf DownButtonActive = True Then
+            MoveDown()
+            tmrSort.Start()
+        End If
+    End Sub
+
+    Private Sub picDown_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picDown.MouseDown
+        'Used to start the timer running for moving devices down in the list for when a button is held down
+        DownButtonActive = True
+        MoveDown()
+        tmrSort.Start()
+    End Sub
+    Private Sub picDown_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picDown.MouseUp
+        'Used to stop the timer when the button is releases
+        DownButtonActive = False
+    End Sub
+
+#End Region
+
+#Region " Setup Additional Links "
+
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLinkDisplay1.TextChanged
+    End Sub
+
+    Private Sub Label29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label29.Click
+
+    End Sub
+
+    ''' <summary>
+    ''' Both collections are cleared, then refilled in slot order 1 to 10, so index i of
+    ''' LinkDisplays pairs with index i of LinkLinks. An empty text box still takes its slot, which
+    ''' keeps the pairing aligned.
+    ''' </summary>
+    Private Sub btnSaveLinks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveLinks.Click
+        'Save the settings
+        My.Settings.LinkDisplays.Clear()
+        My.Settings.LinkLinks.Clear()
+        My.Settings.LinkDisplays.Add(txtLinkDisplay1.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay2.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay3.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay4.Text)
+        My.Settings.LinkDisplays.Add(txtLinkdisplay5.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay6.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay7.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay8.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay9.Text)
+        My.Settings.LinkDisplays.Add(txtLinkDisplay10.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink1.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink2.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink3.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink4.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink5.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink6.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink7.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink8.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink9.Text)
+        My.Settings.LinkLinks.Add(txtLinkLink10.Text)
+    End Sub
+#End Region
+
+#Region " Log Options "
+    ''' <summary>
+    ''' Settings are saved, then the log window is refreshed so it uses the new filters.
+    ''' </summary>
+    Private Sub btnSaveLogSelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveLogSelection.Click
+        'Save the log options
+        My.Settings.ShowLogMatch = chkShowLog.Checked
+        ' Entries are set by index, so each LogSearch collection must already hold at least four
+        ' items. StringCollection throws ArgumentOutOfRangeException for an index past its count.
+        My.Settings.LogSearch1(0) = txtLog11.Text.Trim
+        My.Settings.LogSearch1(1) = txtLog12.Text.Trim
+        My.Settings.LogSearch1(2) = txtLog13.Text.Trim
+        My.Settings.LogSearch1(3) = txtLog14.Text.Trim
+        My.Settings.LogSearch2(0) = txtLog21.Text.Trim
+        My.Settings.LogSearch2(1) = txtLog22.Text.Trim
+        My.Settings.LogSearch2(2) = txtLog23.Text.Trim
+        My.Settings.LogSearch2(3) = txtLog24.Text.Trim
+        My.Settings.LogSearch3(0) = txtLog31.Text.Trim
+        My.Settings.LogSearch3(1) = txtLog32.Text.Trim
+        My.Settings.LogSearch3(2) = txtLog33.Text.Trim
+        My.Settings.LogSearch3(3) = txtLog34.Text.Trim
+        My.Settings.LogSearch4(0) = txtLog41.Text.Trim
+        My.Settings.LogSearch4(1) = txtLog42.Text.Trim
+        My.Settings.LogSearch4(2) = txtLog43.Text.Trim
+        My.Settings.LogSearch4(3) = txtLog44.Text.Trim
+        My.Settings.Save()
+        HsLogForm.Refresh()
+    End Sub
+
+#End Region
+
+#Region " Profiles "
+
+    ''' <summary>
+    ''' Copies every current setting into one numbered profile section of the INI file. Tables are
+    ''' stored as a count plus numbered entries.
+    ''' </summary>
+    Private Sub btnSaveProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        'Save Current Options to designated Profile Number
+        Dim ProfileSelection As Integer
+        Dim Title As String = "privaBex"
+
+        If lstProfiles.SelectedIndex < 0 Then MsgBox("You must select a Profile before you can save the current Options", MsgBoxStyle.OkOnly, Title) : Exit Sub
+
+        ' List index 0 to 9 maps to profile 1 to 10, stored in sections "Profile01" to
+        ' "Profile10".
+        ProfileSelection = lstProfiles.SelectedIndex + 1
+        If txtProfileName.Text.Length < 1 Then MsgBox("You must enter a name for the Profile you want to replace with the current Options", MsgBoxStyle.OkOnly, Title) : Exit Sub
+
+        ' The buttons are hidden and the label shown while writing. Refresh repaints them before
+        ' the INI writes hold the UI thread.
+        btnSaveProfile.Hide()
+        btnRestoreProfile.Hide()
+        lblSaving.Show()
+        Me.Refresh()
+
+        SaveString(ProfileSelection, "HsComputer", My.Settings.HsComputer)
+        SaveString(ProfileSelection, "HsPort", My.Settings.HsPort)
+        SaveString(ProfileSelection, "HsUsername", My.Settings.HsUsername)
+        SaveString(ProfileSelection, "HsPassword", My.Settings.HsPassword)
+        SaveBinary(ProfileSelection, "DebugLoggingEnabled", My.Settings.DebugLoggingEnabled)
+
+        SaveTable(ProfileSelection, "SavedDeviceTable", My.Settings.SavedDeviceTable)
+
+        SaveTable(ProfileSelection, "SavedLocations", My.Settings.SavedLocations)
+
+        SaveString(ProfileSelection, "DeviceListWindow", My.Settings.DeviceListWindow)
+        SaveBinary(ProfileSelection, "OnTop", My.Settings.OnTop)
+        SaveBinary(ProfileSelection, "ShowBorder", My.Settings.ShowBorder)
+        SaveBinary(ProfileSelection, "ShowLog", My.Settings.ShowLog)
+        SaveString(ProfileSelection, "HsLogWindow", My.Settings.HsLogWindow)
+        SaveString(ProfileSelection, "EventListWindow", My.Settings.EventListWindow)
+
+        SaveTable(ProfileSelection, "SavedEvents", My.Settings.SavedEvents)
+        SaveString(ProfileSelection, "OptionsWindow", My.Settings.OptionsWindow)
+        SaveString(ProfileSelection, "HsUrl", My.Settings.HsUrl)
+
+        SaveBinary(ProfileSelection, "SmallImages", My.Settings.SmallImages)
+        SaveBinary(ProfileSelection, "ShowMyLog", My.Settings.ShowMyLog)
+        SaveString(ProfileSelection, "MyLogWindow", My.Settings.MyLogWindow)
+
+        SaveBinary(ProfileSelection, "SsEnabled", My.Settings.SsEnabled)
+        SaveString(ProfileSelection, "SsStartEvent", My.Settings.SsStartEvent)
+        SaveString(ProfileSelection, "SsStopEvent", My.Settings.SsStopEvent)
+        SaveTable(ProfileSelection, "LinkDisplays", My.Settings.LinkDisplays)
+        SaveTable(ProfileSelection, "LinkLinks", My.Settings.LinkLinks)
+        SaveTable(ProfileSelection, "LogSearch1", My.Settings.LogSearch1)
+        SaveTable(ProfileSelection, "LogSearch2", My.Settings.LogSearch2)
+        SaveTable(ProfileSelection, "LogSearch3", My.Settings.LogSearch3)
+        SaveTable(ProfileSelection, "LogSearch4", My.Settings.LogSearch4)
+        SaveBinary(ProfileSelection, "ShowLogMatch", My.Settings.ShowLogMatch)
+        SaveBinary(ProfileSelection, "MonitorConnection", My.Settings.MonitorConnection)
+        SaveString(ProfileSelection, "MonitorConnectionDevice", My.Settings.MonitorConnectionDevice)
+        SaveBinary(ProfileSelection, "AlertOnTop", My.Settings.AlertOnTop)
+        SaveBinary(ProfileSelection, "ShowOnlySelectedDevices", My.Settings.ShowOnlySelectedDevices)
+        SaveString(ProfileSelection, "DevicesWindow", My.Settings.DevicesWindow)
+
+        ' The TOC entry is set to "1" only after the settings are written. Listing and restoring
+        ' treat a profile as present only when its TOC value is exactly "1".
+        Ini.SaveSetting("TOC", "Profile" & Format(ProfileSelection, "00"), "1")
+
+        SaveString(ProfileSelection, "Name", txtProfileName.Text)
+
+        ' All ten slots are listed again, with unused ones shown as "Not Saved", so list index + 1
+        ' still equals the profile number.
+        lstProfiles.Items.Clear()
+        For i = 1 To 10
+            If Ini.GetSetting("TOC", "Profile" & Format(i, "00")) <> "1" Then lstProfiles.Items.Add("Not Saved") : Continue For
+            lstProfiles.Items.Add(Ini.GetSetting("Profile" & Format(i, "00"), "Name"))
+        Next
+
+        btnSaveProfile.Show()
+        btnRestoreProfile.Show()
+        lblSaving.Hide()
+
+        MsgBox("Profile " & ProfileSelection.ToString("00") & " Saved as " & txtProfileName.Text, MsgBoxStyle.OkOnly, Title)
+    End Sub
+
+    Private Sub SaveString(ByVal ProfileNumber As Integer, ByVal Key As String, ByVal Setting As String)
+        Ini.SaveSetting("Profile" & Format(ProfileNumber, "00"), Key, Setting)
+    End Sub
+
+    Private Sub SaveBinary(ByVal ProfileNumber As Integer, ByVal Key As String, ByVal Setting As Boolean)
+        Dim Temp As String
+        ' Booleans are stored as "1" or "0". RestoreBinary reads anything other than "1" as False.
+        If Setting = True Then Temp = "1" Else Temp = "0"
+        Ini.SaveSetting("Profile" & Format(ProfileNumber, "00"), Key, Temp)
+    End Sub
+
+    Private Sub SaveTable(ByVal ProfileNumber As Integer, ByVal Key As String, ByVal Setting As System.Collections.Specialized.StringCollection)
+        Dim TempStr As String
+        ' The count is written as four digits and the entries under Key0001 upward. For example, 3
+        ' links give LinkLinksCount=0003 and LinkLinks0001 to LinkLinks0003. Restore reads only
+        ' keys 1 to Count.
+        Ini.SaveSetting("Profile" & Format(ProfileNumber, "00"), Key & "Count", Format(Setting.Count, "0000"))
+        For i = 0 To Setting.Count - 1
+            TempStr = Setting.Item(i)
+            Ini.SaveSetting("Profile" & Format(ProfileNumber, "00"), Key & Format(i + 1, "0000"), TempStr)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Restores every setting from a numbered profile, saves them, then rebuilds the device, event
+    ''' and location data and the forms from the new values.
+    ''' </summary>
+    Private Sub btnRestoreProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        'Restore Saved Options from designated Profile Number
+        Dim SavedDeviceTable As System.Collections.Specialized.StringCollection
+        Dim ProfileSelection As Integer
+        Dim Title As String = "privaBex"
+        Dim WindowCoords() As String
+
+        If lstProfiles.SelectedIndex < 0 Then MsgBox("You must select a Profile to Restore", MsgBoxStyle.OkOnly, Title) : Exit Sub
+
+        ProfileSelection = lstProfiles.SelectedIndex + 1
+        ' The TOC check stops a slot that was never saved from being restored.
+        If Ini.GetSetting("TOC", "Profile" & ProfileSelection.ToString("00")) <> "1" Then MsgBox("Profile " & ProfileSelection.ToString("00") & " does not exist", MsgBoxStyle.OkOnly, Title) : Exit Sub
+
+        btnSaveProfile.Hide()
+        btnRestoreProfile.Hide()
+        OptionsForm.Hide()
+        EventsForm.Hide()
+        DeviceClickForm.Hide()
+
+        My.Settings.HsComputer = RestoreString(ProfileSelection, "HsComputer")
+        My.Settings.HsPort = RestoreString(ProfileSelection, "HsPort")
+        My.Settings.HsUsername = RestoreString(ProfileSelection, "HsUsername")
+        My.Settings.HsPassword = RestoreString(ProfileSelection, "HsPassword")
+        My.Settings.DebugLoggingEnabled = RestoreBinary(ProfileSelection, "DebugLoggingEnabled")
+
+        SavedDeviceTable = RestoreTable(ProfileSelection, "SavedDeviceTable")
+        My.Settings.SavedDeviceTable = SavedDeviceTable
+
+        My.Settings.SavedLocations = RestoreTable(ProfileSelection, "SavedLocations")
+
+        My.Settings.DeviceListWindow = RestoreString(ProfileSelection, "DeviceListWindow")
+        My.Settings.OnTop = RestoreBinary(ProfileSelection, "OnTop")
+        My.Settings.ShowBorder = RestoreBinary(ProfileSelection, "ShowBorder")
+        My.Settings.ShowLog = RestoreBinary(ProfileSelection, "ShowLog")
+        My.Settings.HsLogWindow = RestoreString(ProfileSelection, "HsLogWindow")
+        My.Settings.EventListWindow = RestoreString(ProfileSelection, "EventListWindow")
+        My.Settings.SavedEvents = RestoreTable(ProfileSelection, "SavedEvents")
+        My.Settings.OptionsWindow = RestoreString(ProfileSelection, "OptionsWindow")
+        My.Settings.HsUrl = RestoreString(ProfileSelection, "HsUrl")
+
+        My.Settings.SmallImages = RestoreBinary(ProfileSelection, "SmallImages")
+        My.Settings.ShowMyLog = RestoreBinary(ProfileSelection, "ShowMyLog")
+        My.Settings.MyLogWindow = RestoreString(ProfileSelection, "MyLogWindow")
+        My.Settings.SsEnabled = RestoreBinary(ProfileSelection, "SsEnabled")
+        My.Settings.SsStartEvent = RestoreString(ProfileSelection, "SsStartEvent")
+        My.Settings.SsStopEvent = RestoreString(ProfileSelection, "SsStopEvent")
+
+        My.Settings.LinkDisplays = RestoreTable(ProfileSelection, "LinkDisplays")
+        My.Settings.LinkLinks = RestoreTable(ProfileSelection, "LinkLinks")
+        My.Settings.LogSearch1 = RestoreTable(ProfileSelection, "LogSearch1")
+        My.Settings.LogSearch2 = RestoreTable(ProfileSelection, "LogSearch2")
+        My.Settings.LogSearch3 = RestoreTable(ProfileSelection, "LogSearch3")
+        My.Settings.LogSearch4 = RestoreTable(ProfileSelection, "LogSearch4")
+        My.Settings.ShowLogMatch = RestoreBinary(ProfileSelection, "ShowLogMatch")
+        My.Settings.MonitorConnection = RestoreBinary(ProfileSelection, "MonitorConnection")
+        My.Settings.MonitorConnectionDevice = RestoreString(ProfileSelection, "MonitorConnectionDevice")
+        My.Settings.AlertOnTop = RestoreBinary(ProfileSelection, "AlertOnTop")
+        My.Settings.ShowOnlySelectedDevices = RestoreBinary(ProfileSelection, "ShowOnlySelectedDevices")
+        My.Settings.DevicesWindow = RestoreString(ProfileSelection, "DevicesWindow")
+
+        ' The restored values are persisted before the forms and device data are rebuilt from
+        ' them.
+        My.Settings.Save()
+
+        GetDeviceOptions(True)
+        GetSavedEvents()
+        PopulateLocations()
+        GetAllSelectedDeviceStatus()
+        OptionsForm.PopulateOptionsControls()
+        EventsForm.DisplayEventList()
+        GadgetForm.DisplayDeviceList()
+        btnSaveProfile.Hide()
+        btnRestoreProfile.Hide()
+        GadgetForm.TopMost = My.Settings.OnTop
+        If GadgetForm.TopMost = True Then GadgetForm.picOnTop.Image = My.Resources.OnTopYes Else GadgetForm.picOnTop.Image = My.Resources.OnTopNo
+        If My.Settings.ShowBorder = True Then GadgetForm.FormBorderStyle = Windows.Forms.FormBorderStyle.SizableToolWindow : GadgetForm.picBorder.Image = My.Resources.BoarderYes Else GadgetForm.FormBorderStyle = Windows.Forms.FormBorderStyle.None : GadgetForm.picBorder.Image = My.Resources.BoarderNo
+        ' DeviceListWindow is held as "Top,Left,Height,Width". For example, "100,200,300,150"
+        ' gives Top 100, Left 200, Height 300, Width 150. The string must have at least four
+        ' comma-separated parts.
+        WindowCoords = My.Settings.DeviceListWindow.Split(","c)
+        GadgetForm.Top = WindowCoords(0)
+        GadgetForm.Left = WindowCoords(1)
+        GadgetForm.Height = WindowCoords(2)
+        GadgetForm.Width = WindowCoords(3)
+        GadgetForm.PlaceControls()
+        MsgBox("Restored Profile: " & Ini.GetSetting("Profile" & ProfileSelection.ToString("00"), "Name"), MsgBoxStyle.OkOnly, Title)
+    End Sub
+
+    Private Function RestoreString(ByVal Profile As Integer, ByVal Key As String) As String
+        Return Ini.GetSetting("Profile" & Profile.ToString("00"), Key)
+    End Function
+
+    ''' <summary>
+    ''' Only the exact string "1" gives True.
+    ''' </summary>
+    Private Function RestoreBinary(ByVal Profile As Integer, ByVal Key As String) As Boolean
+        Dim TempStr As String
+        TempStr = Ini.GetSetting("Profile" & Profile.ToString("00"), Key)
+        If TempStr = "1" Then Return True Else Return False
+    End Function
+
+    Private Function RestoreTable(ByVal Profile As Integer, ByVal Key As String) As System.Collections.Specialized.StringCollection
+        Dim TempTable As New System.Collections.Specialized.StringCollection
+        Dim TotalEntries As Integer
+        Dim TempStr As String
+        ' The loop runs from 1 to the stored count, so a count of 0 gives an empty collection.
+        TotalEntries = CInt(Ini.GetSetting("Profile" & Profile.ToString("00"), Key & "Count"))
+        For i = 1 To TotalEntries
+            TempStr = Ini.GetSetting("Profile" & Profile.ToString("00"), Key & i.ToString("0000"))
+            TempTable.Add(TempStr)
+        Next
+        Return TempTable
+    End Function
+
+#End Region
+
+#Region " Monitor Connection "
+
+    Private Sub btnSaveMonitorConnection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        My.Settings.MonitorConnection = chkMonitorConnection.Checked
+        My.Settings.MonitorConnectionDevice = txtMonitorConnection.Text
+        My.Settings.Save()
+        ' When monitoring is enabled, the timer is started straight away.
+        If My.Settings.MonitorConnection = True Then StartupForm.tmrMonitorConnection.Start()
+    End Sub
+
+    Private Sub chkAlerts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim DvRef As Integer
+        DvRef = SelectedDisplayDeviceRef
+        ' A negative reference means no device is selected, so nothing is changed.
+        If DvRef < 0 Then Exit Sub
+
+        ' The device options are saved on every toggle, so the change survives without a separate
+        ' Save button.
+        If chkAlerts.Checked = True Then DeviceTable(DvRef).EnableAlerts = True Else DeviceTable(DvRef).EnableAlerts = False
+        SaveDeviceOptions()
+    End Sub
+
+    Private Sub chkAlertOnTop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        My.Settings.AlertOnTop = chkAlertOnTop.Checked
+        My.Settings.Save()
+    End Sub
+#End Region
+
+#Region " Change HS URL "
+
+    Private Sub btnSaveURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim NewString As String
+
+        NewString = txtHsURL.Text.Replace("\", "/")
+        While NewString.Length > 0 AndAlso NewString.Substring(NewString.Length - 1, 1) = "/"
+            NewString = NewString.Substring(0, NewString.Length - 1)
+        End While
+        My.Settings.HsUrl = NewString
+        ' The box is updated so it shows the exact value that was stored.
+        txtHsURL.Text = NewString
+        My.Settings.Save()
+    End Sub
+
+#End Region
+
+#Region " Change Multiple Devices "
+
+    Private Sub cboDestination_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Indices 0 to 5 take free text, and 6 takes a status-or-value choice. Any other index
+        ' leaves the controls' visibility unchanged.
+        Select Case cboDestination.SelectedIndex
+            Case 0, 1, 2, 3, 4, 5
+                txtNewText.Show()
+                radCriteriaStatus.Hide()
+                radCriteriaValue.Hide()
+            Case 6
+                txtNewText.Hide()
+                radCriteriaStatus.Show()
+                radCriteriaValue.Show()
+        End Select
+
+    End Sub
+
+    Private Sub btnChangeAllDevices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' With nothing chosen in the drop-down, no device is touched.
+        If cboDestination.SelectedIndex < 0 Then MsgBox("You must specify what to change in the drop-down list", MsgBoxStyle.OkOnly, "privaBex") : Exit Sub
+        Dim CurrentOption As Integer
+        CurrentOption = cboDestination.SelectedIndex
+        For Each dev As KeyValuePair(Of Integer, DeviceOptions) In DeviceTable
+            ' These case numbers must match the order of the cboDestination items and the cases in
+            ' cboDestination_SelectedIndexChanged. The same text is written to every device in
+            ' DeviceTable.
+            Select Case CurrentOption
+                Case 0
+                    dev.Value.Criteria1 = txtNewText.Text
+                Case 1
+                    dev.Value.Criteria2 = txtNewText.Text
+                Case 2
+                    dev.Value.Criteria3 = txtNewText.Text
+                Case 3
+                    dev.Value.Format1 = txtNewText.Text
+                Case 4
+                    dev.Value.Format2 = txtNewText.Text
+                Case 5
+                    dev.Value.Format3 = txtNewText.Text
+                Case 6
+                    ' Checked means the criteria are based on status. Unchecked means they are
+                    ' based on value.
+                    dev.Value.CriteriaBasedOnStatus = radCriteriaStatus.Checked
+            End Select
+        Next
+        ' The options are saved once, after all devices are changed.
+        SaveDeviceOptions()
+        MsgBox("All Devices Updated", MsgBoxStyle.OkOnly, "privaBex")
+    End Sub
+
+#End Region
+End Class
