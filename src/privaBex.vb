@@ -353,20 +353,6 @@ End Class
 Class tenSettings
     Private IniFile As String
     Private IFACE_NAME As String = "privaBex"
-    Private Declare Function WritePrivateProfileString _
-          Lib "kernel32" Alias "WritePrivateProfileStringA" _
-          (ByVal lpApplicationName As String, _
-          ByVal lpKeyName As String, _
-          ByVal lpString As String, _
-          ByVal lpFileName As String) As Integer
-    Private Declare Function GetPrivateProfileString _
-          Lib "kernel32" Alias "GetPrivateProfileStringA" _
-          (ByVal lpApplicationName As String, _
-          ByVal lpKeyName As String, _
-          ByVal lpDefault As String, _
-          ByVal lpReturnedString As String, _
-          ByVal nSize As Integer, _
-          ByVal lpFileName As String) As Integer
 
     Public Sub New(IniFilePath As String)
         IniFile = IniFilePath
