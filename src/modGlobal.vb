@@ -25,6 +25,13 @@ Module modGlobal
 
     Friend DisplayContainsAnAlert = False
 
+    ''' <summary>
+    ''' GetDisplayType's answer when no criterion matched.
+    ''' </summary>
+    Friend Enum tenDisplayType
+        dtnone = 0
+    End Enum
+
     Public hsinterface As HomeSeer2.application
     Public hs As Scheduler.hsapplication
 
@@ -33,6 +40,13 @@ Module modGlobal
     ''' </summary>
     Public Const SWP_NOSIZE = 1
     Public Const SWP_NOMOVE = 2
+    ''' <summary>
+    ''' SetWindowPos insert-after values (topmost, not topmost) and flags (show window, do not activate).
+    ''' </summary>
+    Public Const HWND_TOPMOST = -1
+    Public Const HWND_NOTOPMOST = -2
+    Public Const SWP_SHOWWINDOW = &H40
+    Public Const SWP_NOACTIVATE = &H10
 
     ' Forms
     Friend SSS As ScreenSaverStatus
@@ -75,12 +89,6 @@ Module modGlobal
     ''' Indexed by device status 0 to 17; BuildDisplayLine guards the range.
     ''' </summary>
     Friend PossibleStatus() As String = {"0", "1", "On", "Off", "Dim", "Dim", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15", "16", "Unknown"}
-
-    Friend Declare Auto Function ShowWindow Lib "user32.dll" (ByVal hwnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
-
-    <DllImport("user32.dll", EntryPoint:="SetWindowPos", CharSet:=CharSet.Auto, CallingConvention:=CallingConvention.StdCall)> _
-    Public Function SetWindowPos(ByVal hWnd As IntPtr, ByVal hWndInsertAfter As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal uFlags As Integer) As Boolean
-    End Function
 
 #End Region
 
