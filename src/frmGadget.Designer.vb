@@ -71,7 +71,6 @@ Partial Class frmGadget
         Me.webDeviceList.ScrollBarsEnabled = False
         Me.webDeviceList.Size = New System.Drawing.Size(192, 230)
         Me.webDeviceList.TabIndex = 0
-        Me.webDeviceList.Url = New System.Uri("", System.UriKind.Relative)
         '
         'pnlIcons
         '
