@@ -49,6 +49,47 @@ Partial Public Class frmOptions
     End Sub
 
     ''' <summary>
+    ''' Moving a device up is moving the one above it down; the selection then follows the device.
+    ''' </summary>
+    Private Sub MoveUp()
+        Dim SaveIndex As Integer = lstSortDevices.SelectedIndex
+        If SaveIndex < 1 Then Beep() : Exit Sub
+        lstSortDevices.SelectedIndex = SaveIndex - 1
+        MoveDown()
+        lstSortDevices.SelectedIndex = SaveIndex - 1
+    End Sub
+
+    ''' <summary>
+    ''' Lists the devices the gadget shows, in its order. Writing the resolved positions back keeps
+    ''' that order and parts tied devices, so a swap always moves them.
+    ''' </summary>
+    Private Sub PopulateSortedDevicesList()
+        Dim dev As DeviceOptions
+        lstSortDevices.Items.Clear()
+        For Each kvp As KeyValuePair(Of Integer, Integer) In SortedDeviceRefs()
+            dev = DeviceTable(kvp.Value)
+            dev.SortPosition = kvp.Key
+            If dev.Selected And Locations(dev.Location) Then lstSortDevices.Items.Add(New TaggedString(dev.Location & " " & dev.Name, dev.Referencenumber))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Position to device ref as DisplayDeviceList orders them: a tie moves to the next free position.
+    ''' </summary>
+    Friend Shared Function SortedDeviceRefs() As SortedList(Of Integer, Integer)
+        Dim SortTable As New SortedList(Of Integer, Integer)
+        Dim Pos As Integer
+        For Each dev As DeviceOptions In DeviceTable.Values
+            Pos = dev.SortPosition
+            While SortTable.ContainsKey(Pos)
+                Pos += 1
+            End While
+            SortTable.Add(Pos, dev.Referencenumber)
+        Next
+        Return SortTable
+    End Function
+
+    ''' <summary>
     ''' MoveUp runs at once so a single click moves one place. The timer then repeats the move for
     ''' as long as the button is held.
     ''' </summary>
@@ -176,7 +217,7 @@ Partial Public Class frmOptions
     ''' Copies every current setting into one numbered profile section of the INI file. Tables are
     ''' stored as a count plus numbered entries.
     ''' </summary>
-    Private Sub btnSaveProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSaveProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveProfile.Click
         'Save Current Options to designated Profile Number
         Dim ProfileSelection As Integer
         Dim Title As String = "privaBex"
@@ -284,7 +325,7 @@ Partial Public Class frmOptions
     ''' Restores every setting from a numbered profile, saves them, then rebuilds the device, event
     ''' and location data and the forms from the new values.
     ''' </summary>
-    Private Sub btnRestoreProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRestoreProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestoreProfile.Click
         'Restore Saved Options from designated Profile Number
         Dim SavedDeviceTable As System.Collections.Specialized.StringCollection
         Dim ProfileSelection As Integer
@@ -355,8 +396,8 @@ Partial Public Class frmOptions
         OptionsForm.PopulateOptionsControls()
         EventsForm.DisplayEventList()
         GadgetForm.DisplayDeviceList()
-        btnSaveProfile.Hide()
-        btnRestoreProfile.Hide()
+        btnSaveProfile.Show()
+        btnRestoreProfile.Show()
         GadgetForm.TopMost = My.Settings.OnTop
         If GadgetForm.TopMost = True Then GadgetForm.picOnTop.Image = My.Resources.OnTopYes Else GadgetForm.picOnTop.Image = My.Resources.OnTopNo
         If My.Settings.ShowBorder = True Then GadgetForm.FormBorderStyle = Windows.Forms.FormBorderStyle.SizableToolWindow : GadgetForm.picBorder.Image = My.Resources.BoarderYes Else GadgetForm.FormBorderStyle = Windows.Forms.FormBorderStyle.None : GadgetForm.picBorder.Image = My.Resources.BoarderNo
@@ -402,7 +443,7 @@ Partial Public Class frmOptions
 
 #Region " Monitor Connection "
 
-    Private Sub btnSaveMonitorConnection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSaveMonitorConnection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveMonitorConnection.Click
         My.Settings.MonitorConnection = chkMonitorConnection.Checked
         My.Settings.MonitorConnectionDevice = txtMonitorConnection.Text
         My.Settings.Save()
@@ -410,7 +451,7 @@ Partial Public Class frmOptions
         If My.Settings.MonitorConnection = True Then StartupForm.tmrMonitorConnection.Start()
     End Sub
 
-    Private Sub chkAlerts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkAlerts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAlerts.CheckedChanged
         Dim DvRef As Integer
         DvRef = SelectedDisplayDeviceRef
         ' A negative reference means no device is selected, so nothing is changed.
@@ -422,7 +463,7 @@ Partial Public Class frmOptions
         SaveDeviceOptions()
     End Sub
 
-    Private Sub chkAlertOnTop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkAlertOnTop_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAlertOnTop.CheckedChanged
         My.Settings.AlertOnTop = chkAlertOnTop.Checked
         My.Settings.Save()
     End Sub
@@ -430,7 +471,7 @@ Partial Public Class frmOptions
 
 #Region " Change HS URL "
 
-    Private Sub btnSaveURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSaveURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveURL.Click
         Dim NewString As String
 
         NewString = txtHsURL.Text.Replace("\", "/")
@@ -447,7 +488,7 @@ Partial Public Class frmOptions
 
 #Region " Change Multiple Devices "
 
-    Private Sub cboDestination_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboDestination_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDestination.SelectedIndexChanged
         ' Indices 0 to 5 take free text, and 6 takes a status-or-value choice. Any other index
         ' leaves the controls' visibility unchanged.
         Select Case cboDestination.SelectedIndex
@@ -463,7 +504,7 @@ Partial Public Class frmOptions
 
     End Sub
 
-    Private Sub btnChangeAllDevices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnChangeAllDevices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChangeAllDevices.Click
         ' With nothing chosen in the drop-down, no device is touched.
         If cboDestination.SelectedIndex < 0 Then MsgBox("You must specify what to change in the drop-down list", MsgBoxStyle.OkOnly, "privaBex") : Exit Sub
         Dim CurrentOption As Integer
@@ -494,6 +535,319 @@ Partial Public Class frmOptions
         ' The options are saved once, after all devices are changed.
         SaveDeviceOptions()
         MsgBox("All Devices Updated", MsgBoxStyle.OkOnly, "privaBex")
+    End Sub
+
+#End Region
+
+#Region " Form "
+
+    Private Sub frmOptions_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' OptionsWindow holds "top,left,height,width"; only the position is used, the size is fixed.
+        Dim xa() As String = My.Settings.OptionsWindow.Split(","c)
+        Top = CInt(xa(0))
+        Left = CInt(xa(1))
+        If EventsForm IsNot Nothing Then EventsPanelWasVisible = EventsForm.Visible : EventsForm.Hide()
+        ' webI0 shows the CAPI image (%i0), webI1 to webI9 the device string's images (%i1 to %i9).
+        webPics = New WebBrowser() {webI1, webI2, webI3, webI4, webI5, webI6, webI7, webI8, webI9}
+        PopulateOptionsControls()
+        FormIsLoading = False
+    End Sub
+
+    Private Sub frmOptions_Move(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Move
+        If FormIsLoading Then Exit Sub
+        My.Settings.OptionsWindow = Top & "," & Left & "," & Height & "," & Width
+        My.Settings.Save()
+    End Sub
+
+    Private Sub frmOptions_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
+        e.Cancel = True
+        Hide()
+        If EventsPanelWasVisible Then EventsForm.Show() : EventsPanelWasVisible = False
+    End Sub
+
+    Private Sub tabOptions_Selected(ByVal sender As Object, ByVal e As TabControlEventArgs) Handles tabOptions.Selected
+        If e.TabPageIndex = 3 Then DisplaySampleLine()
+        If e.TabPageIndex = 4 Then PopulateSortedDevicesList()
+        If e.TabPageIndex = 7 Then ListProfiles()
+    End Sub
+
+    ''' <summary>
+    ''' Fills every page from the settings and tables; the loading flags keep the list handlers quiet.
+    ''' </summary>
+    Friend Sub PopulateOptionsControls()
+        txtHsComputer.Text = My.Settings.HsComputer
+        txtHsUserid.Text = My.Settings.HsUsername
+        txtHsPassword.Text = My.Settings.HsPassword
+        txtHsURL.Text = My.Settings.HsUrl
+        chkMonitorConnection.Checked = My.Settings.MonitorConnection
+        txtMonitorConnection.Text = My.Settings.MonitorConnectionDevice
+        chkAlertOnTop.Checked = My.Settings.AlertOnTop
+        chkSs.Checked = My.Settings.SsEnabled
+        pnlSs.Visible = chkSs.Checked
+        FillEventCombo(cboSsStart, My.Settings.SsStartEvent)
+        FillEventCombo(cboSsStop, My.Settings.SsStopEvent)
+        chkDisplay16x16.Checked = My.Settings.SmallImages
+
+        IsLoadingchklstLocations = True
+        chklstLocations.Items.Clear()
+        For Each kvp As KeyValuePair(Of String, Boolean) In Locations
+            chklstLocations.Items.Add(kvp.Key, kvp.Value)
+        Next
+        IsLoadingchklstLocations = False
+
+        IsLoadingcboLocation = True
+        cboLocations.Items.Clear()
+        cboLocations.Items.AddRange(Locations.Keys.ToArray)
+        chklstDevices.Items.Clear()
+        IsLoadingcboLocation = False
+
+        LoadingEventCheckList = True
+        chkListEvents.Items.Clear()
+        For Each kvp As KeyValuePair(Of String, Boolean) In EventTable
+            chkListEvents.Items.Add(kvp.Key, kvp.Value)
+        Next
+        LoadingEventCheckList = False
+
+        ' The tables may be new, so no device stays chosen.
+        IsLoadingDisplayDevice = True
+        SelectedDisplayDeviceRef = -1
+        cboDisplayDevice.Items.Clear()
+        cboDisplayLocation.Items.Clear()
+        cboDisplayLocation.Items.AddRange(Locations.Keys.ToArray)
+        IsLoadingDisplayDevice = False
+
+        PopulateSortedDevicesList()
+
+        ' The link and log boxes are found by name (txtLinkDisplay1, txtLinkLink1, txtLog11 ...).
+        For i = 1 To 10
+            TabLinks.Controls("txtLinkDisplay" & i).Text = If(i > My.Settings.LinkDisplays.Count, "", My.Settings.LinkDisplays(i - 1))
+            TabLinks.Controls("txtLinkLink" & i).Text = If(i > My.Settings.LinkLinks.Count, "", My.Settings.LinkLinks(i - 1))
+        Next
+        For i = 1 To 4
+            For j = 1 To 4
+                TabLog.Controls("txtLog" & i & j).Text = My.Settings("LogSearch" & i)(j - 1)
+            Next
+        Next
+        chkShowLog.Checked = My.Settings.ShowLogMatch
+
+        ListProfiles()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the ten profile slots by name, "Not Saved" for an unused one, once the INI exists.
+    ''' </summary>
+    Private Sub ListProfiles()
+        If Ini Is Nothing Then Exit Sub
+        lstProfiles.Items.Clear()
+        For i = 1 To 10
+            If Ini.GetSetting("TOC", "Profile" & Format(i, "00")) <> "1" Then lstProfiles.Items.Add("Not Saved") Else lstProfiles.Items.Add(Ini.GetSetting("Profile" & Format(i, "00"), "Name"))
+        Next
+    End Sub
+
+#End Region
+
+#Region " General "
+
+    Private Sub btnReconnect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReconnect.Click
+        My.Settings.HsComputer = txtHsComputer.Text.Trim
+        My.Settings.HsUsername = txtHsUserid.Text
+        My.Settings.HsPassword = txtHsPassword.Text
+        My.Settings.Save()
+        ConnectToHomeseer(False)
+        If ConnectedToHomeSeer Then GetAllSelectedDeviceStatus()
+        GadgetForm.DisplayDeviceList()
+    End Sub
+
+    Private Sub chkSs_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkSs.CheckedChanged
+        My.Settings.SsEnabled = chkSs.Checked
+        My.Settings.Save()
+        pnlSs.Visible = chkSs.Checked
+    End Sub
+
+    ''' <summary>
+    ''' The empty first item means no event; with nothing selected (while refilled) nothing is stored.
+    ''' </summary>
+    Private Sub cboSs_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboSsStart.SelectedIndexChanged, cboSsStop.SelectedIndexChanged
+        Dim cbo As ComboBox = sender
+        If cbo.SelectedIndex < 0 Then Exit Sub
+        If cbo Is cboSsStart Then My.Settings.SsStartEvent = CStr(cbo.SelectedItem) Else My.Settings.SsStopEvent = CStr(cbo.SelectedItem)
+        My.Settings.Save()
+    End Sub
+
+    Private Sub FillEventCombo(ByVal cbo As ComboBox, ByVal Saved As String)
+        cbo.Items.Clear()
+        cbo.Items.Add("")
+        cbo.Items.AddRange(EventTable.Keys.ToArray)
+        cbo.SelectedIndex = cbo.Items.IndexOf(Saved)
+    End Sub
+
+    Private Sub chkDisplay16x16_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkDisplay16x16.CheckedChanged
+        My.Settings.SmallImages = chkDisplay16x16.Checked
+        My.Settings.Save()
+        GadgetForm.DisplayDeviceList()
+    End Sub
+
+#End Region
+
+#Region " Select Locations, Devices and Events "
+
+    ''' <summary>
+    ''' ItemCheck comes before the check changes, so the new state is e.NewValue.
+    ''' </summary>
+    Private Sub chklstLocations_ItemCheck(ByVal sender As Object, ByVal e As ItemCheckEventArgs) Handles chklstLocations.ItemCheck
+        If IsLoadingchklstLocations Then Exit Sub
+        Locations(chklstLocations.Items(e.Index).ToString) = (e.NewValue = CheckState.Checked)
+        SaveLocations()
+        GadgetForm.DisplayDeviceList()
+    End Sub
+
+    Private Sub cboLocations_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboLocations.SelectedIndexChanged
+        If IsLoadingcboLocation Or cboLocations.SelectedIndex < 0 Then Exit Sub
+        IsLoadingchklstDevices = True
+        chklstDevices.Items.Clear()
+        For Each dev As DeviceOptions In DeviceTable.Values
+            If dev.Location = CStr(cboLocations.SelectedItem) Then chklstDevices.Items.Add(New TaggedString(dev.Name, dev.Referencenumber), dev.Selected)
+        Next
+        IsLoadingchklstDevices = False
+    End Sub
+
+    Private Sub chklstDevices_ItemCheck(ByVal sender As Object, ByVal e As ItemCheckEventArgs) Handles chklstDevices.ItemCheck
+        If IsLoadingchklstDevices Then Exit Sub
+        DeviceTable(CType(chklstDevices.Items(e.Index), TaggedString).Tag).Selected = (e.NewValue = CheckState.Checked)
+        SaveDeviceOptions()
+        GadgetForm.DisplayDeviceList()
+    End Sub
+
+    Private Sub chkListEvents_ItemCheck(ByVal sender As Object, ByVal e As ItemCheckEventArgs) Handles chkListEvents.ItemCheck
+        If LoadingEventCheckList Then Exit Sub
+        EventTable(chkListEvents.Items(e.Index).ToString) = (e.NewValue = CheckState.Checked)
+        SaveEvents()
+        If EventsForm IsNot Nothing Then EventsForm.DisplayEventList()
+    End Sub
+
+    Private Sub btnRefreshDeviceList_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefreshDeviceList.Click
+        RetrieveDevicesAndEvents()
+    End Sub
+
+#End Region
+
+#Region " Device Display Options "
+
+    Private Sub cboDisplayLocation_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboDisplayLocation.SelectedIndexChanged
+        If cboDisplayLocation.SelectedIndex < 0 Then Exit Sub
+        IsLoadingDisplayDevice = True
+        cboDisplayDevice.Items.Clear()
+        For Each dev As DeviceOptions In DeviceTable.Values
+            If dev.Location = CStr(cboDisplayLocation.SelectedItem) Then cboDisplayDevice.Items.Add(New TaggedString(dev.Name, dev.Referencenumber))
+        Next
+        IsLoadingDisplayDevice = False
+        ' The first device is chosen, so the fields never show a device of another location.
+        If cboDisplayDevice.Items.Count > 0 Then cboDisplayDevice.SelectedIndex = 0
+    End Sub
+
+    Private Sub cboDisplayDevice_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboDisplayDevice.SelectedIndexChanged
+        If IsLoadingDisplayDevice Or cboDisplayDevice.SelectedIndex < 0 Then Exit Sub
+        IsLoadingDisplayDevice = True
+        SelectedDisplayDeviceRef = CType(cboDisplayDevice.SelectedItem, TaggedString).Tag
+        Dim dev As DeviceOptions = DeviceTable(SelectedDisplayDeviceRef)
+        radStatus.Checked = dev.CriteriaBasedOnStatus
+        radValue.Checked = Not dev.CriteriaBasedOnStatus
+        txtCriteria1.Text = dev.Criteria1
+        txtCriteria2.Text = dev.Criteria2
+        txtCriteria3.Text = dev.Criteria3
+        txtDisplay1.Text = dev.Format1
+        txtDisplay2.Text = dev.Format2
+        txtDisplay3.Text = dev.Format3
+        chkUseSmallImages.Checked = dev.SmallImages
+        chkAlerts.Checked = dev.EnableAlerts
+        IsLoadingDisplayDevice = False
+        UpdateDeviceStatusFields()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the chosen device's live data, its images and its preview line in the gadget's page frame.
+    ''' </summary>
+    Friend Sub UpdateDeviceStatusFields()
+        If Not DeviceTable.ContainsKey(SelectedDisplayDeviceRef) Then Exit Sub
+        Dim dev As DeviceOptions = DeviceTable(SelectedDisplayDeviceRef)
+        Dim Imgs() As String = ExtractImagesFromDeviceString(dev.DeviceString)
+        ReDim Preserve Imgs(8)
+        txtLocation.Text = dev.Location
+        txtLocation2.Text = dev.Location2
+        txtName.Text = dev.Name
+        txtStatusNumber.Text = dev.Status.ToString
+        If dev.Status >= 0 And dev.Status <= 17 Then txtStatusText.Text = PossibleStatus(dev.Status) Else txtStatusText.Text = "????"
+        txtValueNumber.Text = dev.Value.ToString
+        txtValueNumber00.Text = (dev.Value / 100.0).ToString
+        If dev.Values.ContainsKey(dev.Value.ToString) Then txtValueText.Text = dev.Values(dev.Value.ToString) Else txtValueText.Text = ""
+        lstStatusValue.Items.Clear()
+        For Each kvp As KeyValuePair(Of String, String) In dev.Values
+            lstStatusValue.Items.Add(kvp.Key & " = " & kvp.Value)
+        Next
+        txtDeviceString.Text = dev.DeviceString
+        txtText.Text = ExtractTextFromDeviceString(dev.DeviceString)
+        txtHsStatus.Text = dev.CapiStatus
+        webI0.DocumentText = PageFrame("<img alt='' src='" & My.Settings.HsUrl & dev.CapiImage & "'>")
+        For i = 0 To 8
+            webPics(i).DocumentText = PageFrame(Imgs(i))
+        Next
+        DisplaySampleLine()
+    End Sub
+
+    Friend Sub DisplaySampleLine()
+        If Not DeviceTable.ContainsKey(SelectedDisplayDeviceRef) Then Exit Sub
+        webDisplayLine.DocumentText = PageFrame(BuildDisplayLine(SelectedDisplayDeviceRef, DisplayedFormat))
+    End Sub
+
+    ''' <summary>
+    ''' The gadget's page (frmGadget_Load's Buf) with Body inside MainDiv; PageFrame("") is Buf.
+    ''' </summary>
+    Friend Shared Function PageFrame(ByVal Body As String) As String
+        Dim SmallImages As String = ""
+        If My.Settings.SmallImages Then SmallImages = "height:16px;width:16px;"
+        Return "<HTML><HEAD><STYLE type=""text/css"">" & _
+               "img {overflow:hidden;border:0px;padding:0px;margin:0px;vertical-align:middle;" & SmallImages & "}" & _
+               " .devlist {font-family:arial;font-size:10px;font-weight:bold;color:#ffff00;cursor:hand;overflow:hidden;}" & _
+               "</STYLE></HEAD>" & _
+               "<BODY style='border:0px;padding:0px;margin:0px;' bgcolor='#003399' oncontextmenu='return false;'><DIV id='MainDiv'>" & Body & "</DIV></BODY></HTML>"
+    End Function
+
+    ''' <summary>
+    ''' Show 1 to 3 also pick the previewed format. Of the two radio buttons only the one being
+    ''' checked acts, so a switch saves once.
+    ''' </summary>
+    Private Sub DeviceOption_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles btnShow1.Click, btnShow2.Click, btnShow3.Click, radStatus.CheckedChanged, radValue.CheckedChanged, chkUseSmallImages.CheckedChanged
+        If IsLoadingDisplayDevice Or SelectedDisplayDeviceRef < 0 Then Exit Sub
+        If TypeOf sender Is RadioButton AndAlso Not sender.Checked Then Exit Sub
+        If TypeOf sender Is Button Then DisplayedFormat = Array.IndexOf(New Button() {btnShow1, btnShow2, btnShow3}, sender) + 1
+        TakeDeviceFields(DeviceTable(SelectedDisplayDeviceRef))
+        SaveAndRedraw()
+    End Sub
+
+    Private Sub btnReplicate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReplicate.Click
+        If SelectedDisplayDeviceRef < 0 Then Beep() : Exit Sub
+        For Each dev As DeviceOptions In DeviceTable.Values
+            TakeDeviceFields(dev)
+        Next
+        SaveAndRedraw()
+    End Sub
+
+    Private Sub TakeDeviceFields(ByVal dev As DeviceOptions)
+        dev.CriteriaBasedOnStatus = radStatus.Checked
+        dev.Criteria1 = txtCriteria1.Text
+        dev.Criteria2 = txtCriteria2.Text
+        dev.Criteria3 = txtCriteria3.Text
+        dev.Format1 = txtDisplay1.Text
+        dev.Format2 = txtDisplay2.Text
+        dev.Format3 = txtDisplay3.Text
+        dev.SmallImages = chkUseSmallImages.Checked
+    End Sub
+
+    Private Sub SaveAndRedraw()
+        SaveDeviceOptions()
+        DisplaySampleLine()
+        GadgetForm.DisplayDeviceList()
     End Sub
 
 #End Region
