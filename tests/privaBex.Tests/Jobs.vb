@@ -1,0 +1,306 @@
+Imports privaBex
+
+''' <summary>
+''' The jobs of the running program, one test each, in name order; the program starts once, as the
+''' user starts it, against the server stand-in's sample house, and answers Yes to the first-run
+''' question.
+''' </summary>
+<TestCaseOrderer("privaBex.Tests.ByName", "privaBex.Tests")>
+Partial Public Class Jobs
+    Private Shared ReadOnly LeftButton As Object = New With {.button = 1}
+    Private Shared ReadOnly RightButton As Object = New With {.button = 2}
+
+    Public Sub New()
+        StartProgram()
+    End Sub
+
+    Private Shared Function GadgetHtml() As String
+        Return Ui(Function() GadgetForm.webDeviceList.Document.GetElementById("MainDiv").InnerHtml)
+    End Function
+
+    Private Shared Function LineOf(ByVal devRef As Integer) As String
+        Return Ui(Function() GadgetForm.webDeviceList.Document.GetElementById("dev" & devRef.ToString("000000")).OuterHtml)
+    End Function
+
+    <Fact>
+    Public Sub Job01_StartConnectsAndShowsTheGadget()
+        Assert.True(ConnectedToHomeSeer)
+        Assert.True(Ui(Function() StartupForm.TrayIcon.Visible AndAlso GadgetForm.Visible AndAlso Not StartupForm.Visible))
+        Assert.True(Logged("Homeseer Connection Successful"))
+        Assert.Contains("Kitchen Light", GadgetHtml())
+    End Sub
+
+    <Fact>
+    Public Sub Job03_RetrieveSkipsZWaveAndLaysSavedOptionsOver()
+        Assert.Equal({1, 2, 3, 4, 6}, Ui(Function() DeviceTable.Keys.ToArray))
+        Assert.True(Logged("Z-Wave Device Skipped: Outside Garage Door"))
+        Ui(Sub()
+               DeviceTable(3).Format1 = "%N porch"
+               SaveDeviceOptions()
+               StartupForm.RetrieveAllDevicesToolStripMenuItem.PerformClick()
+           End Sub)
+        Assert.Equal("%N porch", Ui(Function() DeviceTable(3).Format1))
+        Assert.Equal(5, Settings.SavedDeviceTable.Count)
+        Assert.Equal(4, Settings.SavedEvents.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Job04_GadgetListsSelectedDevicesOfShownLocationsInOrder()
+        Ui(Sub()
+               DeviceTable(2).Selected = False
+               Locations("Kitchen") = False
+               GadgetForm.DisplayDeviceList()
+           End Sub)
+        Dim html = GadgetHtml()
+        Assert.DoesNotContain("dev000001", html)
+        Assert.DoesNotContain("dev000002", html)
+        Assert.Contains("dev000004", html)
+        Ui(Sub()
+               DeviceTable(2).Selected = True
+               Locations("Kitchen") = True
+               DeviceTable(4).SortPosition = -1
+               Alerts(4) = 5
+               GadgetForm.DisplayDeviceList()
+           End Sub)
+        html = GadgetHtml()
+        Assert.True(html.IndexOf("dev000004") < html.IndexOf("dev000001"))
+        Assert.Contains("#990000", LineOf(4))
+        Assert.Contains("Heat", LineOf(4))
+        Ui(Sub() GadgetForm.HtmlEvents(2, Nothing, "000001"))
+        Assert.EndsWith("background-color:#000000;overflow:visible;", Ui(Function() GadgetForm.webDeviceList.Document.GetElementById("dev000001").Style))
+        Ui(Sub()
+               Alerts.Remove(4)
+               GadgetForm.Height = 60
+               GadgetForm.DisplayDeviceList()
+               Raise(GadgetForm.picDown, "Click")
+           End Sub)
+        Assert.Equal(10, Ui(Function() GadgetForm.webDeviceList.Document.Body.ScrollTop))
+        Ui(Sub() Raise(GadgetForm.picUp, "MouseDown"))
+        WaitFor(Function() GadgetForm.webDeviceList.Document.Body.ScrollTop = 0)
+        Ui(Sub()
+               Raise(GadgetForm.picUp, "MouseUp")
+               GadgetForm.Height = 360
+           End Sub)
+        Assert.False(Ui(Function() GadgetForm.tmrGadgetScroll.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub Job05_ServerEventsUpdateTheLineAndTheLogs()
+        hs.ExecX10("A3", "ON", 0, 0, False)
+        WaitFor(Function() DeviceTable(3).Status = 2 AndAlso GadgetHtml().Contains("dev000003"))
+        Assert.Contains("#990000", LineOf(3))
+        WaitFor(Function() Not LineOf(3).Contains("#990000"), 15)
+        hs.WriteLog("Test", "hello from the server")
+        WaitFor(Function() ServerLogged("hello from the server"))
+        StartupForm.HSEvent(999, New Object() {999, "x"})
+        Assert.True(Logged("HsEvent: p0=999"))
+    End Sub
+
+    <Fact>
+    Public Sub Job06_DevicePanelShowsAndRunsActions()
+        Ui(Sub() GadgetForm.HtmlEvents(4, LeftButton, "000002"))
+        Assert.True(Ui(Function() DeviceClickForm.Visible))
+        Assert.Equal("Floor Lamp", Ui(Function() DeviceClickForm.lblDeviceName.Text))
+        Assert.Equal({"On", "Off", "Dim 25%", "Dim 75%"}, Ui(Function() DeviceClickForm.lstActions.Items.Cast(Of Object).Select(Function(a) a.ToString).ToArray))
+        Ui(Sub()
+               DeviceClickForm.lstActions.SelectedIndex = 3
+               Raise(DeviceClickForm.lstActions, "DoubleClick")
+           End Sub)
+        WaitFor(Function() DeviceTable(2).Value = 75)
+        Ui(Sub() DeviceClickForm.btnEdit.PerformClick())
+        Assert.Equal(3, Ui(Function() OptionsForm.tabOptions.SelectedIndex))
+        Assert.Equal(2, Ui(Function() CType(OptionsForm.cboDisplayDevice.SelectedItem, TaggedString).Tag))
+        Ui(Sub()
+               OptionsForm.Hide()
+               GadgetForm.HtmlEvents(4, LeftButton, "000002")
+           End Sub)
+        Assert.False(Ui(Function() DeviceClickForm.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub Job07_RightClickSwitchesTheDeviceOff()
+        Ui(Sub() GadgetForm.HtmlEvents(4, RightButton, "000001"))
+        Assert.Equal(3, hs.DeviceStatus("A1"))
+        WaitFor(Function() DeviceTable(1).Status = 3)
+    End Sub
+
+    <Fact>
+    Public Sub Job08_DevicesWindowRunsAnAction()
+        Ui(Sub() Raise(GadgetForm.picDevices, "Click"))
+        Assert.Equal({"Kitchen", "Living Room", "Outside"}, Ui(Function() DevicesForm.lstLocations.Items.Cast(Of String).ToArray))
+        Ui(Sub()
+               DevicesForm.lstLocations.SelectedItem = "Living Room"
+               DevicesForm.lstDevices.SelectedIndex = 1
+               DevicesForm.lstActions.SelectedIndex = 2
+               Raise(DevicesForm.lstActions, "DoubleClick")
+           End Sub)
+        WaitFor(Function() DeviceTable(4).Value = 2)
+        Ui(Sub()
+               Locations("Outside") = False
+               DevicesForm.chkShowOnlySelected.Checked = True
+               DevicesForm.Top = 123
+           End Sub)
+        Assert.Equal({"Kitchen", "Living Room"}, Ui(Function() DevicesForm.lstLocations.Items.Cast(Of String).ToArray))
+        Assert.StartsWith("123,", Settings.DevicesWindow)
+        Ui(Sub()
+               Locations("Outside") = True
+               DevicesForm.chkShowOnlySelected.Checked = False
+               DevicesForm.Hide()
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job09_EventsWindowTriggersAnEvent()
+        Ui(Sub()
+               EventTable("Good Night") = True
+               EventsForm.DisplayEventList()
+               Raise(GadgetForm.picEvents, "Click")
+               EventsForm.lstEvents.SelectedIndex = 0
+               Raise(EventsForm.lstEvents, "DoubleClick")
+           End Sub)
+        Assert.True(Ui(Function() EventsForm.Visible AndAlso EventsForm.lblStatus.Visible))
+        WaitFor(Function() ServerLogged("Event Trigger Good Night"))
+        WaitFor(Function() Not EventsForm.lblStatus.Visible)
+        Ui(Sub() EventsForm.Hide())
+    End Sub
+
+    <Fact>
+    Public Sub Job10_ServerLogFlagsMatchesAndFreezes()
+        Settings.LogSearch1(0) = "garage"
+        Settings.ShowLogMatch = True
+        Ui(Sub() HsLogForm.Hide())
+        hs.WriteLog("Test", "Garage door opened")
+        WaitFor(Function() HsLogForm.Visible AndAlso NewLogAlert)
+        Ui(Sub()
+               HsLogForm.btnFreezeLog.PerformClick()
+               HsLogForm.lstHomeseerLog.SelectedIndex = 0
+           End Sub)
+        hs.WriteLog("Test", "while frozen")
+        WaitFor(Function() ServerLogged("while frozen"))
+        Assert.Equal(0, Ui(Function() HsLogForm.lstHomeseerLog.SelectedIndex))
+        Settings.LogSearch1(0) = ""
+        Ui(Sub()
+               HsLogForm.btnFreezeLog.PerformClick()
+               HsLogForm.Hide()
+               NewLogAlert = False
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job11_OwnLogWindowShowsAndHides()
+        Dim shown = Settings.ShowMyLog
+        Ui(Sub() StartupForm.mnuShowMyLog.PerformClick())
+        Assert.Equal(Not shown, Ui(Function() MyLogForm.Visible AndAlso StartupForm.mnuShowMyLog.Checked))
+        Assert.Equal(Not shown, Settings.ShowMyLog)
+        Ui(Sub() StartupForm.mnuShowMyLog.PerformClick())
+        Assert.Equal(shown, Ui(Function() MyLogForm.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub Job12_LinksOpenRelativeToTheServerUrl()
+        Settings.HsUrl = "http://localhost/"
+        Settings.LinkDisplays.AddRange({"Status", "Site"})
+        Settings.LinkLinks.AddRange({"/stat", "http://localhost:81/x"})
+        For i = 0 To 1
+            Dim n = i
+            Ui(Sub()
+                   Raise(GadgetForm.picHS, "MouseUp")
+                   GadgetForm.lstLinks.SelectedIndex = n
+                   Raise(GadgetForm.lstLinks, "DoubleClick")
+               End Sub)
+        Next
+        Assert.True(Logged("Linking to: http://localhost/stat"))
+        Assert.True(Logged("Linking to: http://localhost:81/x"))
+        Settings.HsUrl = "http://localhost"
+    End Sub
+
+    <Fact>
+    Public Sub Job13_GadgetWindowToggles()
+        Dim onTop = Settings.OnTop
+        Ui(Sub() Raise(GadgetForm.picOnTop, "Click"))
+        Assert.Equal(Not onTop, Ui(Function() GadgetForm.TopMost))
+        Ui(Sub() Raise(GadgetForm.picBorder, "Click"))
+        Assert.Equal(FormBorderStyle.None, Ui(Function() GadgetForm.FormBorderStyle))
+        Assert.False(Settings.ShowBorder)
+        Ui(Sub()
+               Raise(GadgetForm.picBorder, "Click")
+               GadgetForm.Top = 77
+               StartupForm.GetType.GetMethod("TrayIcon_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(StartupForm, {Nothing, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+           End Sub)
+        Assert.StartsWith("77,", Settings.DeviceListWindow)
+        Assert.True(Ui(Function() GadgetForm.TopMost) AndAlso Settings.OnTop)
+        Ui(Sub() Raise(GadgetForm.picHS, "MouseUp", MouseButtons.Right))
+        Assert.True(Ui(Function() StartupForm.mnuTrayIconMenu.Visible))
+        Ui(Sub() StartupForm.mnuTrayIconMenu.Hide())
+    End Sub
+
+    <Fact>
+    Public Sub Job21_ScreenSaverTriggersTheChosenEvents()
+        Settings.SsEnabled = True
+        Settings.SsStartEvent = "Screen Saver On"
+        Settings.SsStopEvent = "Screen Saver Off"
+        Ui(Sub() FirstSsCheck = True)
+        XSet("s activate")
+        WaitFor(Function() Not FirstSsCheck, 10)
+        Assert.True(ServerLogged("Event Trigger Screen Saver Off"))
+        Assert.False(ServerLogged("Event Trigger Screen Saver On"))
+        WaitFor(Function() ServerLogged("Event Trigger Screen Saver On"), 10)
+        Dim count = Ui(Function() HsLogForm.lstHomeseerLog.Items.Count)
+        XSet("s reset")
+        WaitFor(Function() HsLogForm.lstHomeseerLog.Items.Cast(Of Object).Skip(count).Any(Function(l) l.ToString.Contains("Event Trigger Screen Saver Off")), 10)
+        Settings.SsEnabled = False
+    End Sub
+
+    Private Shared Sub XSet(ByVal args As String)
+        Process.Start(New ProcessStartInfo("xset", args) With {.UseShellExecute = False}).WaitForExit()
+    End Sub
+
+    <Fact>
+    Public Sub Job22_ConnectionWatchSetsTheHeartbeatAndReconnects()
+        Settings.MonitorConnection = True
+        Settings.MonitorConnectionDevice = "Z99"
+        Ui(Sub() StartupForm.tmrMonitorConnection.Interval = 300)
+        WaitFor(Function() hs.DeviceStringByName("Kitchen Heartbeat") Like "##:##:## [AP]M")
+        Ui(Sub() StartupForm.tmrMonitorConnection.Stop())
+        Threading.Thread.Sleep(500)
+        Ui(Sub()
+               LastEventReceivedTime = Now.AddSeconds(-121)
+               StartupForm.tmrMonitorConnection.Start()
+           End Sub)
+        WaitFor(Function() Logged("Not Receiving HS Events"))
+        WaitFor(Function() ConnectedToHomeSeer AndAlso Logged("Reconnecting to HS"))
+        Settings.MonitorConnectionDevice = "X77"
+        WaitFor(Function() Logged("HomeSeer Connection Failed for Device: X77"))
+        Settings.MonitorConnection = False
+        WaitFor(Function() ConnectedToHomeSeer)
+        Ui(Sub() StartupForm.tmrMonitorConnection.Interval = 15000)
+    End Sub
+
+    <Fact>
+    Public Sub Y_Job23_ExitSavesTheDeviceOptions()
+        Ui(Sub()
+               DeviceTable(1).Format2 = "saved on exit"
+               StartupForm.ExitToolStripMenuItem.PerformClick()
+           End Sub)
+        WaitFor(Function() StartupForm.IsDisposed)
+        Assert.Contains(Settings.SavedDeviceTable.Cast(Of String), Function(r) r.StartsWith("1^") AndAlso r.Contains("^saved on exit^"))
+    End Sub
+
+    <Fact>
+    Public Sub Z_Job02_FailedConnectionOpensTheConnectionDialog()
+        Settings.HsPassword = "wrong"
+        Run()
+        WaitFor(Function() ConnectionForm IsNot Nothing AndAlso ConnectionForm.Visible)
+        Assert.True(Logged("Connection Failed"))
+        Assert.Contains("No Connection to HomeSeer", GadgetHtml())
+        Ui(Sub()
+               ConnectionForm.txtHsComputer.Text = "localhost:"
+               ConnectionForm.txtHsPassword.Text = "default"
+           End Sub)
+        Assert.Equal("localhost", Ui(Function() ConnectionForm.txtHsComputer.Text))
+        Dim closing = StartupForm
+        Ui(Sub() ConnectionForm.Button2.PerformClick())
+        WaitFor(Function() closing.IsDisposed)
+        Assert.Equal("default", Settings.HsPassword)
+    End Sub
+End Class
