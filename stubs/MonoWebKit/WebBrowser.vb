@@ -55,6 +55,9 @@ Namespace Mono.WebKit
             Doc.Open("<html><head></head><body></body></html>")
             View = New PageView(Me) With {.Dock = DockStyle.Fill}
             Control.FromHandle(handle).Controls.Add(View)
+            ' An undisposed WebBrowser is finalized at exit, and its Shutdown call through the proxy
+            ' then fails in the runtime; there is nothing here that needs finalizing.
+            GC.SuppressFinalize(Control.FromHandle(handle))
             Return True
         End Function
 
