@@ -159,12 +159,13 @@ Namespace Scheduler
         End Sub
     End Class
 
-    Public Class clsDeviceEnumeration
-        Private ReadOnly list As List(Of DeviceClass), count As Integer
+    ''' <summary>Walks a list; CountChanged tells that the list grew or shrank since the walk began.</summary>
+    Public Class Enumeration(Of T)
+        Private ReadOnly list As List(Of T), count As Integer
         Private i As Integer
 
-        Friend Sub New(ByVal devices As List(Of DeviceClass))
-            list = devices : count = devices.Count
+        Friend Sub New(ByVal items As List(Of T))
+            list = items : count = items.Count
         End Sub
 
         Public ReadOnly Property Finished As Boolean
@@ -179,36 +180,24 @@ Namespace Scheduler
             End Get
         End Property
 
-        Public Function GetNext() As DeviceClass
+        Public Function GetNext() As T
             i += 1
             Return list(i - 1)
         End Function
     End Class
 
-    Public Class clsEventEnumeration
-        Private ReadOnly list As List(Of EventClass), count As Integer
-        Private i As Integer
-
-        Friend Sub New(ByVal events As List(Of EventClass))
-            list = events : count = events.Count
+    Public Class clsDeviceEnumeration
+        Inherits Enumeration(Of DeviceClass)
+        Friend Sub New(ByVal devices As List(Of DeviceClass))
+            MyBase.New(devices)
         End Sub
+    End Class
 
-        Public ReadOnly Property Finished As Boolean
-            Get
-                Return i >= list.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property CountChanged As Boolean
-            Get
-                Return list.Count <> count
-            End Get
-        End Property
-
-        Public Function GetNext() As EventClass
-            i += 1
-            Return list(i - 1)
-        End Function
+    Public Class clsEventEnumeration
+        Inherits Enumeration(Of EventClass)
+        Friend Sub New(ByVal events As List(Of EventClass))
+            MyBase.New(events)
+        End Sub
     End Class
 
     Public Class CAPIControl
