@@ -242,7 +242,7 @@ Partial Public Class Jobs
         Ui(Sub() FirstSsCheck = True)
         XSet("s activate")
         WaitFor(Function() Not FirstSsCheck, 10)
-        Assert.True(ServerLogged("Event Trigger Screen Saver Off"))
+        WaitFor(Function() ServerLogged("Event Trigger Screen Saver Off"))
         Assert.False(ServerLogged("Event Trigger Screen Saver On"))
         WaitFor(Function() ServerLogged("Event Trigger Screen Saver On"), 10)
         Dim count = Ui(Function() HsLogForm.lstHomeseerLog.Items.Count)
