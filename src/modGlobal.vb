@@ -232,6 +232,11 @@ Module modGlobal
                 Else
                     DO_temp.SmallImages = False
                 End If
+                If arrs(14) = "1" Then
+                    DO_temp.EnableAlerts = True
+                Else
+                    DO_temp.EnableAlerts = False
+                End If
                 ' Saved options apply only to devices HomeSeer still reports, and location and
                 ' name stay as HomeSeer gives them. Records for vanished devices are dropped when
                 ' SaveDeviceOptions rewrites the list.
@@ -247,6 +252,7 @@ Module modGlobal
                     DO_dev.Format3 = arrs(11)
                     DO_dev.SmallImages = DO_temp.SmallImages
                     DO_dev.SortPosition = arrs(13)
+                    DO_dev.EnableAlerts = DO_temp.EnableAlerts
                 End If
             End If
         End While

@@ -36,10 +36,14 @@ Partial Public Class Jobs
         Assert.True(Logged("Z-Wave Device Skipped: Outside Garage Door"))
         Ui(Sub()
                DeviceTable(3).Format1 = "%N porch"
+               DeviceTable(1).EnableAlerts = False
                SaveDeviceOptions()
                StartupForm.RetrieveAllDevicesToolStripMenuItem.PerformClick()
            End Sub)
         Assert.Equal("%N porch", Ui(Function() DeviceTable(3).Format1))
+        Assert.False(Ui(Function() DeviceTable(1).EnableAlerts))
+        Assert.True(Ui(Function() DeviceTable(3).EnableAlerts))
+        Assert.EndsWith("^0", Settings.SavedDeviceTable.Cast(Of String).First(Function(r) r.StartsWith("1^")))
         Assert.Equal(5, Settings.SavedDeviceTable.Count)
         Assert.Equal(4, Settings.SavedEvents.Count)
     End Sub
