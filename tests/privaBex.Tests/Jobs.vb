@@ -229,13 +229,16 @@ Partial Public Class Jobs
         Ui(Sub()
                Raise(GadgetForm.picBorder, "Click")
                GadgetForm.Top = 77
-               StartupForm.GetType.GetMethod("TrayIcon_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(StartupForm, {Nothing, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+               ' A click on the tray icon: Mono's NotifyIcon raises Click and MouseClick from its mouse-up.
+               Raise(StartupForm.TrayIcon, "MouseUp")
            End Sub)
         Assert.StartsWith("77,", Settings.DeviceListWindow)
         Assert.True(Ui(Function() GadgetForm.TopMost) AndAlso Settings.OnTop)
-        Ui(Sub() Raise(GadgetForm.picHS, "MouseUp", MouseButtons.Right))
-        Assert.True(Ui(Function() StartupForm.mnuTrayIconMenu.Visible))
-        Ui(Sub() StartupForm.mnuTrayIconMenu.Hide())
+        For Each icon As Object In {StartupForm.TrayIcon, GadgetForm.picHS}
+            Ui(Sub() Raise(icon, "MouseUp", MouseButtons.Right))
+            Assert.True(Ui(Function() StartupForm.mnuTrayIconMenu.Visible))
+            Ui(Sub() StartupForm.mnuTrayIconMenu.Hide())
+        Next
     End Sub
 
     <Fact>
