@@ -599,9 +599,13 @@ Public Class frmGadget
 
             Try
                 MyLog("Linking to: " & StrCallString, False)
-                ' Process.Start hands the URL to the shell's default handler. A failure is logged,
-                ' not raised.
-                System.Diagnostics.Process.Start(StrCallString)
+                ' Process.Start hands the URL to the shell's default handler, on Unix through
+                ' xdg-open (the desktop's browser or $BROWSER). A failure is logged, not raised.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then
+                    System.Diagnostics.Process.Start("xdg-open", StrCallString)
+                Else
+                    System.Diagnostics.Process.Start(StrCallString)
+                End If
             Catch ex As Exception
                 MyLog("Link Failed for: " & StrCallString, True)
             End Try

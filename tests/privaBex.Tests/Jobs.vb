@@ -202,6 +202,11 @@ Partial Public Class Jobs
 
     <Fact>
     Public Sub Job12_LinksOpenRelativeToTheServerUrl()
+        ' xdg-open hands each URL to $BROWSER, here a script that records it.
+        Dim browser = IO.Path.Combine(DataDir, "browser.sh"), opened = IO.Path.Combine(DataDir, "opened.txt")
+        IO.File.WriteAllText(browser, "#!/bin/sh" & vbLf & "echo ""$1"" >> " & opened & vbLf)
+        Process.Start(New ProcessStartInfo("chmod", "+x " & browser) With {.UseShellExecute = False}).WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", browser)
         Settings.HsUrl = "http://localhost/"
         Settings.LinkDisplays.AddRange({"Status", "Site"})
         Settings.LinkLinks.AddRange({"/stat", "http://localhost:81/x"})
@@ -215,6 +220,9 @@ Partial Public Class Jobs
         Next
         Assert.True(Logged("Linking to: http://localhost/stat"))
         Assert.True(Logged("Linking to: http://localhost:81/x"))
+        WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 2)
+        Assert.Equal({"http://localhost/stat", "http://localhost:81/x"}, IO.File.ReadAllLines(opened).OrderBy(Function(l) l, StringComparer.Ordinal).ToArray)
+        Assert.False(Logged("Link Failed"))
         Settings.HsUrl = "http://localhost"
     End Sub
 
