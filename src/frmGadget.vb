@@ -49,25 +49,7 @@ Public Class frmGadget
 
         Dim Buf As String
 
-        Dim SmallImages As String
-        If My.Settings.SmallImages Then
-
-            ' With SmallImages set, every image in the list is forced to 16 x 16 pixels.
-            SmallImages = "height:16px;width:16px;"
-
-        Else
-
-            SmallImages = ""
-
-        End If
-
-        ' The body colour matches the form and link list colour #003399. oncontextmenu returns
-        ' false so a right-click does not open the browser menu.
-        Buf = "<HTML><HEAD><STYLE type=""text/css"">" & _
-               "img {overflow:hidden;border:0px;padding:0px;margin:0px;vertical-align:middle;" & SmallImages & "}" & _
-               " .devlist {font-family:arial;font-size:10px;font-weight:bold;color:#ffff00;cursor:hand;overflow:hidden;}" & _
-               "</STYLE></HEAD>" & _
-               "<BODY style='border:0px;padding:0px;margin:0px;' bgcolor='#003399' oncontextmenu='return false;'><DIV id='MainDiv'></DIV></BODY></HTML>"
+        Buf = PageFrame("")
 
         If GadgetForm.webDeviceList.Document Is Nothing Then
             GadgetForm.webDeviceList.DocumentText = Buf
@@ -319,6 +301,55 @@ Public Class frmGadget
         My.Settings.Save()
     End Sub
 
+    ''' <summary>
+    ''' The gadget's page with Body inside MainDiv; the options dialog shows its previews in it.
+    ''' </summary>
+    Friend Shared Function PageFrame(ByVal Body As String) As String
+        Dim SmallImages As String
+        If My.Settings.SmallImages Then
+
+            ' With SmallImages set, every image in the list is forced to 16 x 16 pixels.
+            SmallImages = "height:16px;width:16px;"
+
+        Else
+
+            SmallImages = ""
+
+        End If
+
+        ' The body colour matches the form and link list colour #003399. oncontextmenu returns
+        ' false so a right-click does not open the browser menu.
+        Return "<HTML><HEAD><STYLE type=""text/css"">" & _
+               "img {overflow:hidden;border:0px;padding:0px;margin:0px;vertical-align:middle;" & SmallImages & "}" & _
+               " .devlist {font-family:arial;font-size:10px;font-weight:bold;color:#ffff00;cursor:hand;overflow:hidden;}" & _
+               "</STYLE></HEAD>" & _
+               "<BODY style='border:0px;padding:0px;margin:0px;' bgcolor='#003399' oncontextmenu='return false;'><DIV id='MainDiv'>" & Body & "</DIV></BODY></HTML>"
+    End Function
+
+    ''' <summary>
+    ''' Position to device ref in the order DisplayDeviceList shows them.
+    ''' </summary>
+    Friend Shared Function SortedDeviceRefs() As SortedList(Of Integer, Integer)
+        Dim SortTable As New SortedList(Of Integer, Integer)
+        Dim intTempPosition As Integer
+
+        For Each oDevice As DeviceOptions In DeviceTable.Values
+
+            intTempPosition = oDevice.SortPosition
+
+            ' A tied SortPosition moves the later device to the next free key. For example,
+            ' positions 3, 3, 4 become 3, 4, 5, so among ties the iteration order of
+            ' DeviceTable.Values decides who comes first.
+            While SortTable.ContainsKey(intTempPosition)
+                intTempPosition += 1
+            End While
+
+            SortTable.Add(intTempPosition, oDevice.Referencenumber)
+
+        Next
+        Return SortTable
+    End Function
+
     Friend Sub DisplayDeviceList()
 
         'formats JavaScript and HTML needed to display the complete device list
@@ -343,7 +374,7 @@ Public Class frmGadget
         'The DevList is built in order from SortTable
         'and written to the WebBrowser control.
 
-        Dim SortTable As New SortedList(Of Integer, Integer)
+        Dim SortTable As SortedList(Of Integer, Integer)
         Dim DevList As String = ""
         Dim Buffer As String 'Used to gather name, etc device
 
@@ -356,24 +387,10 @@ Public Class frmGadget
 
         Dim oTempDevice As DeviceOptions
         Dim DisplayType As Integer
-        Dim intTempPosition As Integer
 
         If ConnectedToHomeSeer Then
 
-            For Each oDevice As DeviceOptions In DeviceTable.Values
-
-                intTempPosition = oDevice.SortPosition
-
-                ' A tied SortPosition moves the later device to the next free key. For example,
-                ' positions 3, 3, 4 become 3, 4, 5, so among ties the iteration order of
-                ' DeviceTable.Values decides who comes first.
-                While SortTable.ContainsKey(intTempPosition)
-                    intTempPosition += 1
-                End While
-
-                SortTable.Add(intTempPosition, oDevice.Referencenumber)
-
-            Next
+            SortTable = SortedDeviceRefs()
 
             DisplayContainsAnAlert = False
 

@@ -66,28 +66,12 @@ Partial Public Class frmOptions
     Private Sub PopulateSortedDevicesList()
         Dim dev As DeviceOptions
         lstSortDevices.Items.Clear()
-        For Each kvp As KeyValuePair(Of Integer, Integer) In SortedDeviceRefs()
+        For Each kvp As KeyValuePair(Of Integer, Integer) In frmGadget.SortedDeviceRefs()
             dev = DeviceTable(kvp.Value)
             dev.SortPosition = kvp.Key
             If dev.Selected And Locations(dev.Location) Then lstSortDevices.Items.Add(New TaggedString(dev.Location & " " & dev.Name, dev.Referencenumber))
         Next
     End Sub
-
-    ''' <summary>
-    ''' Position to device ref as DisplayDeviceList orders them: a tie moves to the next free position.
-    ''' </summary>
-    Friend Shared Function SortedDeviceRefs() As SortedList(Of Integer, Integer)
-        Dim SortTable As New SortedList(Of Integer, Integer)
-        Dim Pos As Integer
-        For Each dev As DeviceOptions In DeviceTable.Values
-            Pos = dev.SortPosition
-            While SortTable.ContainsKey(Pos)
-                Pos += 1
-            End While
-            SortTable.Add(Pos, dev.Referencenumber)
-        Next
-        Return SortTable
-    End Function
 
     ''' <summary>
     ''' MoveUp runs at once so a single click moves one place. The timer then repeats the move for
@@ -788,30 +772,17 @@ Partial Public Class frmOptions
         txtDeviceString.Text = dev.DeviceString
         txtText.Text = ExtractTextFromDeviceString(dev.DeviceString)
         txtHsStatus.Text = dev.CapiStatus
-        webI0.DocumentText = PageFrame("<img alt='' src='" & My.Settings.HsUrl & dev.CapiImage & "'>")
+        webI0.DocumentText = frmGadget.PageFrame("<img alt='' src='" & My.Settings.HsUrl & dev.CapiImage & "'>")
         For i = 0 To 8
-            webPics(i).DocumentText = PageFrame(Imgs(i))
+            webPics(i).DocumentText = frmGadget.PageFrame(Imgs(i))
         Next
         DisplaySampleLine()
     End Sub
 
     Friend Sub DisplaySampleLine()
         If Not DeviceTable.ContainsKey(SelectedDisplayDeviceRef) Then Exit Sub
-        webDisplayLine.DocumentText = PageFrame(BuildDisplayLine(SelectedDisplayDeviceRef, DisplayedFormat))
+        webDisplayLine.DocumentText = frmGadget.PageFrame(BuildDisplayLine(SelectedDisplayDeviceRef, DisplayedFormat))
     End Sub
-
-    ''' <summary>
-    ''' The gadget's page (frmGadget_Load's Buf) with Body inside MainDiv; PageFrame("") is Buf.
-    ''' </summary>
-    Friend Shared Function PageFrame(ByVal Body As String) As String
-        Dim SmallImages As String = ""
-        If My.Settings.SmallImages Then SmallImages = "height:16px;width:16px;"
-        Return "<HTML><HEAD><STYLE type=""text/css"">" & _
-               "img {overflow:hidden;border:0px;padding:0px;margin:0px;vertical-align:middle;" & SmallImages & "}" & _
-               " .devlist {font-family:arial;font-size:10px;font-weight:bold;color:#ffff00;cursor:hand;overflow:hidden;}" & _
-               "</STYLE></HEAD>" & _
-               "<BODY style='border:0px;padding:0px;margin:0px;' bgcolor='#003399' oncontextmenu='return false;'><DIV id='MainDiv'>" & Body & "</DIV></BODY></HTML>"
-    End Function
 
     ''' <summary>
     ''' Show 1 to 3 also pick the previewed format. Of the two radio buttons only the one being
