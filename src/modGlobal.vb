@@ -1214,10 +1214,10 @@ Module modGlobal
         ' Spaces are replaced before substitution, so only the format's own spaces become &nbsp;
         ' and names keep plain spaces.
         FormatString = FormatString.Replace(" ", "&nbsp;")    ' Replace spaces
-        FormatString = FormatString.Replace("%N", DO_dev.Name)     'Name
+        FormatString = FormatString.Replace("%N", System.Net.WebUtility.HtmlEncode(DO_dev.Name))     'Name
         ' "%L2" must be replaced before "%L", or it would become the location followed by "2".
-        FormatString = FormatString.Replace("%L2", DO_dev.Location2)  'Location2
-        FormatString = FormatString.Replace("%L", DO_dev.Location)  'Location
+        FormatString = FormatString.Replace("%L2", System.Net.WebUtility.HtmlEncode(DO_dev.Location2))  'Location2
+        FormatString = FormatString.Replace("%L", System.Net.WebUtility.HtmlEncode(DO_dev.Location))  'Location
         ' Replace is case-sensitive, so %s (numeric status) and %S (status word) stay distinct.
         FormatString = FormatString.Replace("%s", DO_dev.Status.ToString)        'Device Status
         ' Status indexes PossibleStatus, which has 18 entries (0 to 17); anything outside that
@@ -1307,7 +1307,7 @@ Module modGlobal
     BorderColor & _
     tStr & _
     "overflow:hidden' " & _
-    "title='" & DO_dev.Location & "' " & _
+    "title='" & System.Net.WebUtility.HtmlEncode(DO_dev.Location) & "' " & _
     "onmouseover='window.external.HtmlEvents(2,event,""" & Format(DO_dev.Referencenumber, "000000") & """)' " & _
      "onmouseout='window.external.HtmlEvents(3,event,""" & Format(DO_dev.Referencenumber, "000000") & """)' " & _
     "oncontextmenu='return false;' " & _

@@ -86,6 +86,21 @@ Partial Public Class Jobs
                GadgetForm.Height = 360
            End Sub)
         Assert.False(Ui(Function() GadgetForm.tmrGadgetScroll.Enabled))
+        ' A name or location holding an apostrophe or markup is shown as text.
+        Ui(Sub()
+               Locations("Bob's Den") = True
+               DeviceTable(2).Location = "Bob's Den"
+               DeviceTable(2).Name = "Bob's <i>Lamp</i>"
+               GadgetForm.DisplayDeviceList()
+           End Sub)
+        Assert.DoesNotContain("<i>", LineOf(2))
+        Assert.DoesNotContain("Bob's", LineOf(2))
+        Ui(Sub()
+               DeviceTable(2).Location = "Living Room"
+               DeviceTable(2).Name = "Floor Lamp"
+               Locations.Remove("Bob's Den")
+               GadgetForm.DisplayDeviceList()
+           End Sub)
     End Sub
 
     <Fact>
