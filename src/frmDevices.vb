@@ -38,6 +38,7 @@ Public Class frmDevices
 
     Private Sub lstLocations_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstLocations.SelectedIndexChanged
         lstDevices.Items.Clear()
+        If lstLocations.SelectedIndex < 0 Then Exit Sub
         For Each kvp As KeyValuePair(Of Integer, DeviceOptions) In DeviceTable
             If kvp.Value.Location = lstLocations.Items(lstLocations.SelectedIndex) Then
                 If My.Settings.ShowOnlySelectedDevices Then
@@ -51,6 +52,7 @@ Public Class frmDevices
 
     Private Sub lstDevices_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDevices.SelectedIndexChanged
         If Not ConnectedToHomeSeer Then Exit Sub
+        If lstDevices.SelectedIndex < 0 Then Exit Sub
         ' The Tag is the DeviceTable key stored when the device was listed.
         Dim d As DeviceOptions = DeviceTable(CType(lstDevices.Items(lstDevices.SelectedIndex), TaggedString).Tag)
         SelectedDevice = d.Referencenumber

@@ -155,6 +155,10 @@ Partial Public Class Jobs
            End Sub)
         WaitFor(Function() DeviceTable(4).Value = 2)
         Ui(Sub()
+               DevicesForm.lstDevices.SelectedIndex = -1
+               DevicesForm.lstLocations.SelectedIndex = -1
+           End Sub)
+        Ui(Sub()
                Locations("Outside") = False
                DevicesForm.chkShowOnlySelected.Checked = True
                DevicesForm.Top = 123
