@@ -21,9 +21,12 @@ Public Class frmEvents
     End Sub
 
     Private Sub frmEvents_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Every close is cancelled, whatever its reason, and the form is only hidden.
-        Hide()
-        e.Cancel = True
+        ' A close by the user is cancelled and the form only hidden; other close reasons let the
+        ' form close.
+        If e.CloseReason = CloseReason.UserClosing Then
+            Hide()
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub PlaceControls()

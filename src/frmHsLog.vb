@@ -18,11 +18,13 @@ Public Class frmHsLog
     End Sub
 
     Private Sub frmHsLog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Me.Hide()
-        frmStartup.mnuShowLog.Checked = False
-        My.Settings.ShowLog = False
-        My.Settings.Save()
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Hide()
+            frmStartup.mnuShowLog.Checked = False
+            My.Settings.ShowLog = False
+            My.Settings.Save()
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub frmHsLog_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move

@@ -2,11 +2,13 @@ Public Class frmMyLog
     Friend FormIsLoading As Boolean = True
 
     Private Sub frmMyLog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Me.Hide()
-        frmStartup.mnuShowMyLog.Checked = False
-        My.Settings.ShowMyLog = False
-        My.Settings.Save()
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Hide()
+            frmStartup.mnuShowMyLog.Checked = False
+            My.Settings.ShowMyLog = False
+            My.Settings.Save()
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub frmMyLog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

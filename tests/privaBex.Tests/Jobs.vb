@@ -188,6 +188,21 @@ Partial Public Class Jobs
     End Sub
 
     <Fact>
+    Public Sub Job09to11_ToolWindowsHideForTheUserAndCloseOtherwise()
+        For Each f As Form In {EventsForm, HsLogForm, MyLogForm}
+            Ui(Sub() f.Show())
+            Assert.True(Ui(Function() CloseCancelled(f, CloseReason.UserClosing) AndAlso Not f.Visible))
+            Assert.False(Ui(Function() CloseCancelled(f, CloseReason.ApplicationExitCall)))
+        Next
+    End Sub
+
+    Private Shared Function CloseCancelled(ByVal f As Form, ByVal reason As CloseReason) As Boolean
+        Dim args As New FormClosingEventArgs(reason, False)
+        f.GetType.GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {args})
+        Return args.Cancel
+    End Function
+
+    <Fact>
     Public Sub Job10_ServerLogFlagsMatchesAndFreezes()
         Settings.LogSearch1(0) = "garage"
         Settings.ShowLogMatch = True
