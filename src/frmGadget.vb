@@ -582,10 +582,10 @@ Public Class frmGadget
 
             Dim StrCallString As String
 
-            ' The length check keeps Substring(0, 7) in range. The prefix test is
-            ' case-insensitive.
+            ' The length check keeps Substring(0, 7) in range. The prefix test for http:// and
+            ' https:// is case-insensitive.
             If strAddLink.Length > 6 Then
-                If strAddLink.ToUpper.Substring(0, 7) = "HTTP://" Then
+                If strAddLink.ToUpper.Substring(0, 7) = "HTTP://" Or strAddLink.ToUpper.StartsWith("HTTPS://") Then
                     StrCallString = strAddLink
                 Else
                     'strip off beginning "/" char if it exists
@@ -603,7 +603,7 @@ Public Class frmGadget
                 End If
             Else
                 'strip off beginning "/" char if it exists
-                If strAddLink.Substring(0, 1) = "/" Then
+                If strAddLink.StartsWith("/") Then
                     strAddLink = strAddLink.Substring(1)
                 End If
 

@@ -242,9 +242,9 @@ Partial Public Class Jobs
         Process.Start(New ProcessStartInfo("chmod", "+x " & browser) With {.UseShellExecute = False}).WaitForExit()
         Environment.SetEnvironmentVariable("BROWSER", browser)
         Settings.HsUrl = "http://localhost/"
-        Settings.LinkDisplays.AddRange({"Status", "Site"})
-        Settings.LinkLinks.AddRange({"/stat", "http://localhost:81/x"})
-        For i = 0 To 1
+        Settings.LinkDisplays.AddRange({"Status", "Site", "Secure"})
+        Settings.LinkLinks.AddRange({"/stat", "http://localhost:81/x", "https://localhost/y"})
+        For i = 0 To 2
             Dim n = i
             Ui(Sub()
                    Raise(GadgetForm.picHS, "MouseUp")
@@ -254,8 +254,8 @@ Partial Public Class Jobs
         Next
         Assert.True(Logged("Linking to: http://localhost/stat"))
         Assert.True(Logged("Linking to: http://localhost:81/x"))
-        WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 2)
-        Assert.Equal({"http://localhost/stat", "http://localhost:81/x"}, IO.File.ReadAllLines(opened).OrderBy(Function(l) l, StringComparer.Ordinal).ToArray)
+        WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 3)
+        Assert.Equal({"http://localhost/stat", "http://localhost:81/x", "https://localhost/y"}, IO.File.ReadAllLines(opened).OrderBy(Function(l) l, StringComparer.Ordinal).ToArray)
         Assert.False(Logged("Link Failed"))
         Settings.HsUrl = "http://localhost"
     End Sub
