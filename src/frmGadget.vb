@@ -661,18 +661,16 @@ Public Class frmGadget
     End Sub
 
     Private Sub tmrResetAlertOnTop_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrResetAlertOnTop.Tick
-        ' This is a one-shot timer. A user-chosen OnTop keeps the window topmost regardless of
-        ' alerts.
+        ' This is a one-shot timer, started only when an alert or a lost connection forced the
+        ' window topmost. A user-chosen OnTop keeps the window topmost regardless.
         tmrResetAlertOnTop.Stop()
         If My.Settings.OnTop Then
             'if the user has set OnTop=true then ignore the alert
         Else
-            If My.Settings.AlertOnTop Then
-                'reset OnTop (in the windows sense to false)
-                'reset window positionning to where the user most recently placed it
-                SetWindowPos(Me.Handle.ToInt32, HWND_NOTOPMOST, Me.Left, Me.Top, Me.Width, Me.Height, SWP_SHOWWINDOW Or SWP_NOACTIVATE)
-                ShowWindow(Me.Handle, 8)
-            End If
+            'reset OnTop (in the windows sense to false)
+            'reset window positionning to where the user most recently placed it
+            SetWindowPos(Me.Handle.ToInt32, HWND_NOTOPMOST, Me.Left, Me.Top, Me.Width, Me.Height, SWP_SHOWWINDOW Or SWP_NOACTIVATE)
+            ShowWindow(Me.Handle, 8)
         End If
     End Sub
 
