@@ -200,6 +200,9 @@ Module modGlobal
             Loop Until DevEnum.CountChanged = False
         Catch ex As Exception
             MyLog("Failed to Retrieve Devices from HomeSeer, connection dropped", True)
+            ' The half-filled table gives way to the saved one, and polling resumes.
+            GetDeviceOptions(True)
+            StartupForm.tmrEvents.Start()
             HsConnectionDropped(ex.Message)
             frmRetrieveAllDevices.Close()
             frmRetrieveAllDevices.Dispose()
@@ -383,6 +386,7 @@ Module modGlobal
             Loop Until EvntEnum.CountChanged = False
         Catch ex As Exception
             MyLog("Failed to retrieve HS Events, connection dropped", True)
+            GetSavedEvents()
             HsConnectionDropped(ex.Message)
             frmRetrieveAllDevices.Close()
             frmRetrieveAllDevices.Dispose()

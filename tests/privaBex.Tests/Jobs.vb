@@ -46,6 +46,18 @@ Partial Public Class Jobs
         Assert.EndsWith("^0", Settings.SavedDeviceTable.Cast(Of String).First(Function(r) r.StartsWith("1^")))
         Assert.Equal(5, Settings.SavedDeviceTable.Count)
         Assert.Equal(4, Settings.SavedEvents.Count)
+        ' The connection drops during a retrieve: the saved devices stay and polling goes on.
+        Ui(Sub()
+               StartupForm.BeginInvoke(New Action(Sub() StartupForm.RetrieveAllDevicesToolStripMenuItem.PerformClick()))
+               StartupForm.BeginInvoke(New Action(Sub() hsinterface.Disconnect()))
+           End Sub)
+        WaitFor(Function() Logged("Failed to Retrieve Devices from HomeSeer"))
+        Assert.Equal({1, 2, 3, 4, 6}, Ui(Function() DeviceTable.Keys.ToArray))
+        Assert.True(Ui(Function() StartupForm.tmrEvents.Enabled))
+        Ui(Sub()
+               ConnectToHomeseer(False)
+               StartupForm.RetrieveAllDevicesToolStripMenuItem.PerformClick()
+           End Sub)
     End Sub
 
     <Fact>
