@@ -1399,6 +1399,7 @@ Module modGlobal
     End Function
 
     Friend Sub SaverStarted()
+        If ConnectedToHomeSeer = False Then Exit Sub
         If My.Settings.SsEnabled = True Then
             MyLog("Screen Saver Started", False)
             ' An empty event name fires nothing.

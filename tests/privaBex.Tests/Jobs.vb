@@ -309,6 +309,13 @@ Partial Public Class Jobs
         Dim count = Ui(Function() HsLogForm.lstHomeseerLog.Items.Count)
         XSet("s reset")
         WaitFor(Function() HsLogForm.lstHomeseerLog.Items.Cast(Of Object).Skip(count).Any(Function(l) l.ToString.Contains("Event Trigger Screen Saver Off")), 10)
+        ' Without a connection the saver's start triggers nothing.
+        Ui(Sub()
+               hsinterface.Disconnect()
+               HsConnectionDropped("Not Receiving HS Events")
+               SaverStarted()
+               ConnectToHomeseer(False)
+           End Sub)
         Settings.SsEnabled = False
     End Sub
 
