@@ -125,7 +125,7 @@ Partial Public Class frmOptions
 
 #Region " Setup Additional Links "
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLinkDisplay1.TextChanged
+    Private Sub txtLinkDisplay1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLinkDisplay1.TextChanged
     End Sub
 
     Private Sub Label29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label29.Click

@@ -221,7 +221,7 @@ Public Class frmStartup
 
     End Sub
 
-    Private Sub TrayIcon_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TrayIcon.MouseClick
+    Private Sub TrayIcon_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TrayIcon.MouseClick
         ' single click on tray icon brings gadget to front 
 
         ' do not handle right clicks, so mnuTrayIconMenu menu will be shown
