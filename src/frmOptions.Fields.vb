@@ -1,6 +1,5 @@
 Imports System.Drawing.Drawing2D
 Imports System.Xml.XPath
-Imports HomeSeerAPI
 
 Partial Public Class frmOptions
     Inherits System.Windows.Forms.Form
