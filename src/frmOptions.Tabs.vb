@@ -16,7 +16,6 @@ Partial Public Class frmOptions
     Private Sub MoveDown()
         Dim Item As TaggedString
         Dim NewItem As TaggedString
-        Dim i As Integer
         Dim SaveIndex As Integer
         Dim OldPosition As Integer
 
@@ -294,14 +293,12 @@ Partial Public Class frmOptions
     End Sub
 
     Private Sub SaveTable(ByVal ProfileNumber As Integer, ByVal Key As String, ByVal Setting As System.Collections.Specialized.StringCollection)
-        Dim TempStr As String
         ' The count is written as four digits and the entries under Key0001 upward. For example, 3
         ' links give LinkLinksCount=0003 and LinkLinks0001 to LinkLinks0003. Restore reads only
         ' keys 1 to Count.
         Ini.SaveSetting("Profile" & Format(ProfileNumber, "00"), Key & "Count", Format(Setting.Count, "0000"))
         For i = 0 To Setting.Count - 1
-            TempStr = Setting.Item(i)
-            Ini.SaveSetting("Profile" & Format(ProfileNumber, "00"), Key & Format(i + 1, "0000"), TempStr)
+            Ini.SaveSetting("Profile" & Format(ProfileNumber, "00"), Key & Format(i + 1, "0000"), Setting.Item(i))
         Next
     End Sub
 
@@ -311,7 +308,6 @@ Partial Public Class frmOptions
     ''' </summary>
     Private Sub btnRestoreProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestoreProfile.Click
         'Restore Saved Options from designated Profile Number
-        Dim SavedDeviceTable As System.Collections.Specialized.StringCollection
         Dim ProfileSelection As Integer
         Dim Title As String = "privaBex"
         Dim WindowCoords() As String
@@ -334,8 +330,7 @@ Partial Public Class frmOptions
         My.Settings.HsPassword = RestoreString(ProfileSelection, "HsPassword")
         My.Settings.DebugLoggingEnabled = RestoreBinary(ProfileSelection, "DebugLoggingEnabled")
 
-        SavedDeviceTable = RestoreTable(ProfileSelection, "SavedDeviceTable")
-        My.Settings.SavedDeviceTable = SavedDeviceTable
+        My.Settings.SavedDeviceTable = RestoreTable(ProfileSelection, "SavedDeviceTable")
 
         My.Settings.SavedLocations = RestoreTable(ProfileSelection, "SavedLocations")
 
@@ -405,20 +400,16 @@ Partial Public Class frmOptions
     ''' Only the exact string "1" gives True.
     ''' </summary>
     Private Function RestoreBinary(ByVal Profile As Integer, ByVal Key As String) As Boolean
-        Dim TempStr As String
-        TempStr = Ini.GetSetting("Profile" & Profile.ToString("00"), Key)
-        If TempStr = "1" Then Return True Else Return False
+        Return Ini.GetSetting("Profile" & Profile.ToString("00"), Key) = "1"
     End Function
 
     Private Function RestoreTable(ByVal Profile As Integer, ByVal Key As String) As System.Collections.Specialized.StringCollection
         Dim TempTable As New System.Collections.Specialized.StringCollection
         Dim TotalEntries As Integer
-        Dim TempStr As String
         ' The loop runs from 1 to the stored count, so a count of 0 gives an empty collection.
         TotalEntries = CInt(Ini.GetSetting("Profile" & Profile.ToString("00"), Key & "Count"))
         For i = 1 To TotalEntries
-            TempStr = Ini.GetSetting("Profile" & Profile.ToString("00"), Key & i.ToString("0000"))
-            TempTable.Add(TempStr)
+            TempTable.Add(Ini.GetSetting("Profile" & Profile.ToString("00"), Key & i.ToString("0000")))
         Next
         Return TempTable
     End Function
@@ -436,14 +427,12 @@ Partial Public Class frmOptions
     End Sub
 
     Private Sub chkAlerts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAlerts.CheckedChanged
-        Dim DvRef As Integer
-        DvRef = SelectedDisplayDeviceRef
         ' A negative reference means no device is selected, so nothing is changed.
-        If DvRef < 0 Then Exit Sub
+        If SelectedDisplayDeviceRef < 0 Then Exit Sub
 
         ' The device options are saved on every toggle, so the change survives without a separate
         ' Save button.
-        If chkAlerts.Checked = True Then DeviceTable(DvRef).EnableAlerts = True Else DeviceTable(DvRef).EnableAlerts = False
+        If chkAlerts.Checked = True Then DeviceTable(SelectedDisplayDeviceRef).EnableAlerts = True Else DeviceTable(SelectedDisplayDeviceRef).EnableAlerts = False
         SaveDeviceOptions()
     End Sub
 

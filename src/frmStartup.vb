@@ -324,11 +324,6 @@ Public Class frmStartup
         '
         ' also reset out saved running status to skip first check after screen saver program stopped, 
         '   but before privaBex started. 
-        Dim CurrentRunningStatus As Boolean
-        ' This True is the value the Select Case below compares against, so "Case
-        ' CurrentRunningStatus" is the branch taken when the screensaver is running.
-        CurrentRunningStatus = True
-
         ' disable this timer
         tmrSsCheck.Stop()
 
@@ -357,7 +352,7 @@ Public Class frmStartup
                         SaverStopped()
                         SavedRunningStatus = False
                     End If
-                Case CurrentRunningStatus
+                Case True
                     If SavedRunningStatus = False Then
                         SaverStarted()
                         SavedRunningStatus = True

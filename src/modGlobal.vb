@@ -102,14 +102,12 @@ Module modGlobal
         Dim DO_dev As DeviceOptions
         Dim TempValue() As String
         Dim TempValue2() As String
-        Dim TempValue3() As String
 
         Dim lbl As Windows.Forms.Label
 
         Dim tStr As String
         Dim IntVal As Integer
         Dim arrs() As String
-        Dim arr() As String
 
         Dim sdo As System.Collections.Specialized.StringEnumerator
 
@@ -436,8 +434,6 @@ Module modGlobal
         Dim args(6) As Object
 
         Dim Evnt As Integer
-
-        Dim DevRef As Integer
 
         Dim arrs() As String
         Dim tStr As String
@@ -1141,7 +1137,6 @@ Module modGlobal
         Dim ss As String
         Dim ee As Integer
         Dim URLs(0) As String
-        Dim EmptyUrls() As String = {""}
         Dim cnt As Integer = 0
 
         For Each Em In Images
@@ -1536,14 +1531,11 @@ Module modGlobal
 #Region "Version Number"
 
     Public Function Version() As String
-        Dim tStr As String
         Dim ver As System.Diagnostics.FileVersionInfo
         ver = System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
 
         ' Built from the file version resource, not the assembly version.
-        tStr = ver.FileMajorPart & "." & ver.FileMinorPart & "." & ver.FileBuildPart & "." & ver.FilePrivatePart
-
-        Return tStr
+        Return ver.FileMajorPart & "." & ver.FileMinorPart & "." & ver.FileBuildPart & "." & ver.FilePrivatePart
     End Function
 
 #End Region

@@ -363,8 +363,7 @@ Class tenSettings
     End Sub
 
     Public Function GetSetting(ByVal Section As String, ByVal Key As String) As String
-        Dim settingValue = GetIni(Section, Key)
-        Return settingValue
+        Return GetIni(Section, Key)
     End Function
 
     Private Sub tenLog(ByVal a As String, ByVal b As String)
@@ -373,8 +372,7 @@ Class tenSettings
     Private Sub SetIni(ByRef strSection As String, ByRef strKey As String, ByRef strValue As String)
         ' Look in file for section, look for the key if section found
         ' Replace value if found.  Otherwise create key. Otherwise create section and key
-        Dim x As Integer
-        x = WritePrivateProfileString(strSection, strKey, strValue, IniFile)
+        WritePrivateProfileString(strSection, strKey, strValue, IniFile)
     End Sub
     ''' <summary>
     ''' A missing section or key returns an empty string, because the default passed to the API is
