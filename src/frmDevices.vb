@@ -118,7 +118,7 @@ Public Class frmDevices
         Dim xa() As String
         ' Expects "top,left" as written by the Move handler; a missing or non-numeric field
         ' throws.
-        xa = My.Settings.DevicesWindow.Split(CChar(","))
+        xa = My.Settings.DevicesWindow.Split(","c)
         Top = CInt(xa(0))
         Left = CInt(xa(1))
     End Sub

@@ -4,7 +4,7 @@ Public Class frmEvents
     Private Sub frmEvents_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         'This is right AFTER loading
         Dim xa() As String
-        xa = My.Settings.EventListWindow.Split(CChar(","))
+        xa = My.Settings.EventListWindow.Split(","c)
         ' EventListWindow holds four comma-separated fields; only the third and fourth, height and
         ' width, are used here.
         Height = CInt(xa(2))
@@ -55,7 +55,7 @@ Public Class frmEvents
 
     Private Sub frmEvents_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         Dim xa() As String
-        xa = My.Settings.EventListWindow.Split(CChar(","))
+        xa = My.Settings.EventListWindow.Split(","c)
         xa(2) = Height.ToString
         xa(3) = Width.ToString
         ' The first two fields are written back as read, so only the size changes.

@@ -559,12 +559,12 @@ Module modGlobal
                     Else
                         DO_temp.CriteriaBasedOnStatus = True
                     End If
-                    DO_temp.Criteria1 = CType(arrs(6), String)
-                    DO_temp.Criteria2 = CType(arrs(7), String)
-                    DO_temp.Criteria3 = CType(arrs(8), String)
-                    DO_temp.Format1 = CType(arrs(9), String)
-                    DO_temp.Format2 = CType(arrs(10), String)
-                    DO_temp.Format3 = CType(arrs(11), String)
+                    DO_temp.Criteria1 = arrs(6)
+                    DO_temp.Criteria2 = arrs(7)
+                    DO_temp.Criteria3 = arrs(8)
+                    DO_temp.Format1 = arrs(9)
+                    DO_temp.Format2 = arrs(10)
+                    DO_temp.Format3 = arrs(11)
                     If arrs(12) = "1" Then
                         DO_temp.SmallImages = True
                     Else
@@ -1350,11 +1350,10 @@ Module modGlobal
                 Matched = False
                 Exit Function
             End If
-            ' Chr(44) is "," and Chr(58) is ":".
-            a = s.Split(Chr(44))
+            a = s.Split(","c)
             For i = 0 To a.Length - 1
                 If a(i).IndexOf(":") >= 0 Then
-                    b = a(i).Split(Chr(58))
+                    b = a(i).Split(":"c)
                     ' A piece with more than one ":" ends the test as no match, even if later
                     ' pieces would match.
                     If b.Length <> 2 Then

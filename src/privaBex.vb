@@ -12,25 +12,18 @@ Public Class DeviceOptions
     ''' </summary>
     Shared LastSortPosition As Integer = 32000
     Private _ReferenceNumber As Integer
-    ''' <summary>
-    ''' The string "1" converts to True.
-    ''' </summary>
-    Private _Selected As Boolean = "1"
+    Private _Selected As Boolean = True
     Private _Location As String = ""
     Private _Location2 As String = ""
     Private _Name As String = ""
     Private _Status As Integer = 0
     Private _Value As Integer = 0
-    Private _Updated As Boolean = 0
+    Private _Updated As Boolean = False
     Private _Values As New SortedList(Of String, String)
     Private _DeviceString As String = ""
     Private _CapiStatus As String = ""
     Private _CapiImage As String = ""
-    ''' <summary>
-    ''' The field holds the string form of the Boolean. The property converts it back to a Boolean
-    ''' when read.
-    ''' </summary>
-    Private _CriteriaBasedOnStatus As String = True
+    Private _CriteriaBasedOnStatus As Boolean = True
     Private _Criteria1 As String = "2"
     Private _Criteria2 As String = ""
     Private _Criteria3 As String = "4,5"
