@@ -92,14 +92,14 @@ Public Class frmDeviceClick
         If lstActions.SelectedIndex < 0 Then Exit Sub
         Dim ca As Capi = lstActions.Items(lstActions.SelectedIndex)
         Select Case CInt(ca.Type)
-            Case 1
+            Case Classes.DeviceClass.eSetType.RunStatusApi
                 ' Only DIMBF sends the action's Data. Every other value sends 0.
                 If ca.Value.ToString = "DIMBF" Then
                     hs.CAPIHandleStatus(SelectedDevice, ca.Value, ca.Data)
                 Else
                     hs.CAPIHandleStatus(SelectedDevice, ca.Value, 0)
                 End If
-            Case 2
+            Case Classes.DeviceClass.eSetType.DeviceValue
                 Dim d As Scheduler.Classes.DeviceClass = hs.GetDeviceByRef(SelectedDevice)
                 hs.SetDeviceValue((d.hc & d.dc), ca.Value)
 
