@@ -268,11 +268,7 @@ Partial Public Class frmOptions
 
         ' All ten slots are listed again, with unused ones shown as "Not Saved", so list index + 1
         ' still equals the profile number.
-        lstProfiles.Items.Clear()
-        For i = 1 To 10
-            If Ini.GetSetting("TOC", "Profile" & Format(i, "00")) <> "1" Then lstProfiles.Items.Add("Not Saved") : Continue For
-            lstProfiles.Items.Add(Ini.GetSetting("Profile" & Format(i, "00"), "Name"))
-        Next
+        ListProfiles()
 
         btnSaveProfile.Show()
         btnRestoreProfile.Show()
