@@ -643,20 +643,11 @@ Module modGlobal
         Dim cnt As Integer
         Dim Tsl As SortedList(Of Integer, Integer)
         Dim kvp As KeyValuePair(Of Integer, Integer)
-        Dim tSort As Integer
         Dim tInt As Integer
-
-        Tsl = New SortedList(Of Integer, Integer)
 
         ' A clashing position is bumped up by one until it is free. Devices at 5, 5 and 6, visited
         ' in ref order, become 5, 6 and 7, so every device gets a key and none is lost.
-        For Each DO_dev In DeviceTable.Values
-            tSort = DO_dev.SortPosition
-            Do While Tsl.ContainsKey(tSort)
-                tSort = tSort + 1
-            Loop
-            Tsl.Add(tSort, DO_dev.Referencenumber)
-        Next
+        Tsl = frmGadget.SortedDeviceRefs()
 
         'going into tsl has all devices... no missing
         'however, if values were duplicated in sort order
